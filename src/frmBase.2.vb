@@ -542,7 +542,7 @@ Partial Public Class frmBase
         WorkerFinish = True
     End Sub
 
-    Private Sub NewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub NewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemNew.Click, ToolStripbtnNew.Click
         If SaveCheck() Then
             Dim w As New dlgNew
             w.Tag = "New"
@@ -551,7 +551,7 @@ Partial Public Class frmBase
         End If
     End Sub
 
-    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemExit.Click
         Me.Close()
     End Sub
 

@@ -6,17 +6,17 @@ Partial Public Class frmBase
 #Region "ToolStripEvent"
 #Region "PlayControl"
     Private Sub ToolStripBtnPlay_Click(ByVal sender As System.Object, _
-                                       ByVal e As System.EventArgs)
+                                       ByVal e As System.EventArgs) Handles ToolStripBtnPlay.Click, PlayToolStripMenuItem.Click
         '再生主処理
         fControl.Play_Music(StartPlayArea)
     End Sub
 
     Private Sub ToolStripMenuItemOpen_Click(ByVal sender As System.Object, _
-                            ByVal e As System.EventArgs)
+                            ByVal e As System.EventArgs) Handles ToolStripMenuItemOpen.Click
         fIO.OpenFiles() '楽譜を開く
     End Sub
     Private Sub ToolStripMenuItemSaveAs_Click(ByVal sender As System.Object, _
-                                              ByVal e As System.EventArgs)
+                                              ByVal e As System.EventArgs) Handles ToolStripMenuItemSaveAs.Click
 
         ' Saving needs at least one bar and a license. Both tests are always evaluated.
         If Score.Bars > 0 And IsLicense = True Then fIO.SaveAsFiles() 'ファイルを保存
@@ -34,7 +34,7 @@ Partial Public Class frmBase
     '　戻り値　　：なし
     '*************************************************************************************************
     Private Sub ToolStripButtonOpen_Click(ByVal sender As System.Object, _
-                                         ByVal e As System.EventArgs)
+                                         ByVal e As System.EventArgs) Handles ToolStripButtonOpen.Click
         fIO.OpenFiles()
     End Sub
     '*************************************************************************************************
@@ -58,7 +58,7 @@ Partial Public Class frmBase
     '　戻り値　　：なし
     '*************************************************************************************************
     Private Sub ToolStripMenuItemPrint_Click(ByVal sender As System.Object, _
-                                              ByVal e As System.EventArgs)
+                                              ByVal e As System.EventArgs) Handles ToolStripMenuItemPrint.Click, ToolStripButtonPrint.Click
         ' Unlicensed users get a notice instead of the print dialog, except for the score with the
         ' fixed ID checked here, which gets no notice.
         If Score.Bars > 0 Then
@@ -78,7 +78,7 @@ Partial Public Class frmBase
     '　戻り値　　：なし
     '*************************************************************************************************
     Private Sub ToolStripMenuPageSetUp_Click(ByVal sender As System.Object, _
-                    ByVal e As System.EventArgs)
+                    ByVal e As System.EventArgs) Handles ToolStripMenuPageSetUp.Click, ToolStripButtonPrintSetUp.Click
         If fPrint.PageSetupDialog1.ShowDialog() = DialogResult.OK Then
         End If
     End Sub
@@ -112,7 +112,7 @@ Partial Public Class frmBase
         fMain.Select()
     End Sub
     Private Sub SplitContainer3_SplitterMoving(ByVal sender As Object, _
-        ByVal e As System.Windows.Forms.SplitterCancelEventArgs)
+        ByVal e As System.Windows.Forms.SplitterCancelEventArgs) Handles SplitContainer3.SplitterMoving
         Me.Cursor = Cursors.VSplit
     End Sub
     '上側のSplitterを動かしたとき、下側のスクロールバーを動かす
@@ -128,11 +128,11 @@ Partial Public Class frmBase
     End Sub
 
     Private Sub SplitContainer2_SplitterMoving(ByVal sender As Object, _
-                ByVal e As System.Windows.Forms.SplitterCancelEventArgs)
+                ByVal e As System.Windows.Forms.SplitterCancelEventArgs) Handles SplitContainer2.SplitterMoving
         Me.Cursor = Cursors.HSplit
     End Sub
     Private Sub SplitContainer1_SplitterMoving(ByVal sender As Object, _
-                ByVal e As System.Windows.Forms.SplitterCancelEventArgs)
+                ByVal e As System.Windows.Forms.SplitterCancelEventArgs) Handles SplitContainer1.SplitterMoving
         Me.Cursor = Cursors.VSplit
     End Sub
     Private Sub SplitContainer1_SplitterMoved(ByVal sender As System.Object, _
@@ -145,7 +145,7 @@ Partial Public Class frmBase
 #End Region
 
     Private Sub ToolStripBtnDelete_Click(ByVal sender As System.Object, _
-                                         ByVal e As System.EventArgs)
+                                         ByVal e As System.EventArgs) Handles ToolStripBtnDelete.Click, DeleteNoteToolStripMenuItem.Click
         ' Index 0 means no note is selected, since note indexes start at 1.
         If CurNoteIndex > 0 Then Note.Delete(CurNoteIndex, fMain.picScore)
     End Sub
@@ -156,51 +156,51 @@ Partial Public Class frmBase
     '*************************************************************************************************
     Private Sub ToolStripBtnStop_Click(ByVal sender As System.Object, _
                                        ByVal e As System.EventArgs) _
-                                   Handles ToolStripBtnStop.Click
+                                   Handles ToolStripBtnStop.Click, StopToolStripMenuItem.Click
         fControl.Stop_Music()
     End Sub
 
-    Private Sub ToolStripBtnPause_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripBtnPause_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripBtnPause.Click, PauseToolStripMenuItem.Click
 
         fControl.Pause_Music()
 
     End Sub
     Private Sub ReplaceToolStripMenuItem_Click(ByVal sender As System.Object, _
-                    ByVal e As System.EventArgs)
+                    ByVal e As System.EventArgs) Handles ReplaceToolStripMenuItem.Click, ReplaceRToolStripMenuItem.Click
         fIO.Replace_Files()
     End Sub
     Private Sub AddToolStripMenuItem_Click(ByVal sender As System.Object, _
-                    ByVal e As System.EventArgs)
+                    ByVal e As System.EventArgs) Handles AddToolStripMenuItem.Click
         fIO.Add_Files()
     End Sub
 
     Private Sub AddAToolStripMenuItem_Click(ByVal sender As System.Object, _
-                                 ByVal e As System.EventArgs)
+                                 ByVal e As System.EventArgs) Handles AddAToolStripMenuItem.Click
         fIO.Add_Files()
     End Sub
 
     Private Sub ToolStripbtnCorrect_Click(ByVal sender As System.Object, _
-                            ByVal e As System.EventArgs)
+                            ByVal e As System.EventArgs) Handles ToolStripbtnCorrect.Click, CorrectAllAToolStripMenuItem.Click
         fMessage.ButtonCorrect()
     End Sub
     Private Sub BassToolStripButton_Click(ByVal sender As System.Object, _
                                           ByVal e As System.EventArgs) _
-                                 Handles BassToolStripButton.Click
+                                 Handles BassToolStripButton.Click, BassBToolStripMenuItem.Click
         Voice_Select(1)
     End Sub
     Private Sub TenorToolStripButton_Click(ByVal sender As System.Object, _
                                            ByVal e As System.EventArgs) _
-                               Handles TenorToolStripButton.Click
+                               Handles TenorToolStripButton.Click, TenorTToolStripMenuItem.Click
         Voice_Select(2)
     End Sub
     Private Sub AltoToolStripButton_Click(ByVal sender As System.Object, _
                                           ByVal e As System.EventArgs) _
-                            Handles AltoToolStripButton.Click
+                            Handles AltoToolStripButton.Click, AltoAToolStripMenuItem.Click
         Voice_Select(3)
     End Sub
     Private Sub SopranoToolStripButton_Click(ByVal sender As System.Object, _
                             ByVal e As System.EventArgs) _
-                    Handles SopranoToolStripButton.Click
+                    Handles SopranoToolStripButton.Click, SopranoSToolStripMenuItem.Click
         Voice_Select(4)
     End Sub
     ''' <summary>
@@ -257,7 +257,7 @@ Partial Public Class frmBase
     ''' neighbour if there is one, and else to the back one. Index 0 means there is no neighbour.
     ''' </summary>
     Private Sub TieToolStripButton_Click(ByVal sender As System.Object, _
-                            ByVal e As System.EventArgs)
+                            ByVal e As System.EventArgs) Handles TieToolStripButton.Click, TieTToolStripMenuItem.Click
         'タイ記号の実行する
         Dim idx As Integer = CurNoteIndex
         If idx > 0 Then
@@ -280,7 +280,7 @@ Partial Public Class frmBase
         End If
     End Sub
     Private Sub SharpToolStripButton_Click(ByVal sender As System.Object, _
-                            ByVal e As System.EventArgs)
+                            ByVal e As System.EventArgs) Handles SharpToolStripButton.Click, SharpUToolStripMenuItem.Click
         '半音記号をUP
         Dim idx As Integer = CurNoteIndex
         If idx > 0 Then
@@ -303,7 +303,7 @@ Partial Public Class frmBase
     End Sub
 
     Private Sub FlatToolStripButton_Click(ByVal sender As System.Object, _
-                        ByVal e As System.EventArgs)
+                        ByVal e As System.EventArgs) Handles FlatToolStripButton.Click, FlatDToolStripMenuItem.Click
         Dim idx As Integer = CurNoteIndex
         If idx > 0 Then
 
@@ -321,7 +321,7 @@ Partial Public Class frmBase
         End If
     End Sub
     Private Sub FixedLengthFToolStripMenuItem_Click(ByVal sender As System.Object, _
-                            ByVal e As System.EventArgs)
+                            ByVal e As System.EventArgs) Handles FixedLengthFToolStripMenuItem.Click
         Dim sndr As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
         With FixToolStripButton
             .Checked = sndr.Checked
@@ -360,12 +360,12 @@ Partial Public Class frmBase
     End Sub
 
     Private Sub DeleteFileToolStripMenuItem_Click(ByVal sender As System.Object, _
-                        ByVal e As System.EventArgs)
+                        ByVal e As System.EventArgs) Handles DeleteFileToolStripMenuItem.Click
         fIO.Delete_Files()
     End Sub
 
     Private Sub SaveToolStripSplitButton_ButtonClick(ByVal sender As System.Object, _
-                ByVal e As System.EventArgs)
+                ByVal e As System.EventArgs) Handles SaveToolStripSplitButton.ButtonClick
         ' Clicking the main part only opens the drop-down, and the save actions are chosen there.
         SaveToolStripSplitButton.ShowDropDown()
     End Sub
@@ -421,42 +421,42 @@ Partial Public Class frmBase
         fMain.Select()
     End Sub
     Private Sub HiLevelAssistHToolStripMenuItem_Click(ByVal sender As System.Object, _
-                    ByVal e As System.EventArgs)
+                    ByVal e As System.EventArgs) Handles HiLevelAssistHToolStripMenuItem.Click
         Correction_Changed(3)
 
     End Sub
     Private Sub MidLevelAssistMToolStripMenuItem_Click(ByVal sender As System.Object, _
-                            ByVal e As System.EventArgs)
+                            ByVal e As System.EventArgs) Handles MidLevelAssistMToolStripMenuItem.Click
         Correction_Changed(2)
     End Sub
 
     Private Sub LowLevelAssistLToolStripMenuItem_Click(ByVal sender As System.Object, _
-                        ByVal e As System.EventArgs)
+                        ByVal e As System.EventArgs) Handles LowLevelAssistLToolStripMenuItem.Click
         Correction_Changed(1)
     End Sub
     Private Sub NoAssistNToolStripMenuItem_Click(ByVal sender As System.Object, _
-                    ByVal e As System.EventArgs)
+                    ByVal e As System.EventArgs) Handles NoAssistNToolStripMenuItem.Click
         Correction_Changed(0)
     End Sub
 
     Private Sub RealTimeRToolStripMenuItem_Click(ByVal sender As System.Object, _
-                                 ByVal e As System.EventArgs)
+                                 ByVal e As System.EventArgs) Handles RealTimeRToolStripMenuItem.Click
         Correction_Changed(12)
 
     End Sub
 
     Private Sub PackagePToolStripMenuItem_Click(ByVal sender As System.Object, _
-                            ByVal e As System.EventArgs)
+                            ByVal e As System.EventArgs) Handles PackagePToolStripMenuItem.Click
         Correction_Changed(11)
     End Sub
 
     Private Sub NoCorrectionNToolStripMenuItem_Click(ByVal sender As System.Object, _
-                        ByVal e As System.EventArgs)
+                        ByVal e As System.EventArgs) Handles NoCorrectionNToolStripMenuItem.Click
         Correction_Changed(10)
     End Sub
 
     Private Sub nudChordAssistant_ValueChanged(ByVal sender As System.Windows.Forms.NumericUpDown, _
-                               ByVal e As System.EventArgs)
+                               ByVal e As System.EventArgs) Handles nudChordAssistant.ValueChanged
         'コード・アシストの変更
         Correction_Changed(Convert.ToInt16(sender.Value))
     End Sub
@@ -465,7 +465,7 @@ Partial Public Class frmBase
     ''' The offset of 10 maps correction 0, 1 or 2 to 10, 11 or 12 in Correction_Changed.
     ''' </summary>
     Private Sub nudCorrection_ValueChanged(ByVal sender As System.Windows.Forms.NumericUpDown, _
-                               ByVal e As System.EventArgs)
+                               ByVal e As System.EventArgs) Handles nudCorrection.ValueChanged
         'コレクション処理。
         Correction_Changed(Convert.ToInt16(sender.Value + 10))
     End Sub
@@ -475,7 +475,7 @@ Partial Public Class frmBase
     '　戻り値　　：なし
     '*************************************************************************************************
     Private Sub OptionOToolStripMenuItem_Click(ByVal sender As System.Object, _
-                        ByVal e As System.EventArgs)
+                        ByVal e As System.EventArgs) Handles OptionOToolStripMenuItem.Click
         Dim fOption As New DlgOption
         fOption.ShowDialog()
     End Sub
@@ -485,7 +485,7 @@ Partial Public Class frmBase
     '　戻り値　　：なし
     '*************************************************************************************************
     Private Sub PlayTopToolStripMenuItem_Click(ByVal sender As System.Object, _
-                            ByVal e As System.EventArgs)
+                            ByVal e As System.EventArgs) Handles PlayTopToolStripMenuItem.Click, ToolStripBtnPlayTop.Click
         ' Playback is stopped first. A pending insert area has its pitches checked and is then
         ' cleared before playing from area 1.
         fControl.Stop_Music()
@@ -502,7 +502,7 @@ Partial Public Class frmBase
     '　戻り値　　：なし
     '*************************************************************************************************
     Private Sub AboutAToolStripMenuItem_Click(ByVal sender As System.Object, _
-                            ByVal e As System.EventArgs)
+                            ByVal e As System.EventArgs) Handles AboutAToolStripMenuItem.Click
         AboutBox1.ShowDialog()
     End Sub
     '*************************************************************************************************
@@ -511,7 +511,7 @@ Partial Public Class frmBase
     '　戻り値　　：なし
     '*************************************************************************************************
     Private Sub AddLicenseToolStripMenuItem_Click(ByVal sender As System.Object, _
-                            ByVal e As System.EventArgs)
+                            ByVal e As System.EventArgs) Handles AddLicenseToolStripMenuItem.Click
 
         Dim frmLicense As New frmRegist
         frmLicense.ShowDialog()
@@ -523,7 +523,7 @@ Partial Public Class frmBase
     '　戻り値　　：なし
     '*************************************************************************************************
     Private Sub ContentsCToolStripMenuItem_Click(ByVal sender As System.Object, _
-                            ByVal e As System.EventArgs)
+                            ByVal e As System.EventArgs) Handles ContentsCToolStripMenuItem.Click
         Try
             ' Failures to open the help file are shown instead of thrown.
             Help.ShowHelp(Me, HelpFile)
@@ -539,7 +539,7 @@ Partial Public Class frmBase
     '　戻り値　　：なし
     '*************************************************************************************************
     Private Sub lblLink_Click(ByVal sender As System.Object, _
-                               ByVal e As System.EventArgs)
+                               ByVal e As System.EventArgs) Handles lblLink.Click
 
         Dim pgr As New System.Diagnostics.Process
         Dim url As String = _
@@ -557,7 +557,7 @@ Partial Public Class frmBase
     End Sub
 
     Private Sub nudCorrection_ValueChanged(ByVal sender As System.Object, _
-                       ByVal e As System.EventArgs)
+                       ByVal e As System.EventArgs) Handles nudCorrection.ValueChanged
         'レレベル制御の障害対応
         If nudCorrection.Value = 0 Then
             ' A value of 0 (no correction) is marked with a salmon background.
@@ -572,7 +572,7 @@ Partial Public Class frmBase
     '　戻り値　　：なし
     '*************************************************************************************************
     Private Sub nudChordAssistant_ValueChanged(ByVal sender As System.Object, _
-                                ByVal e As System.EventArgs)
+                                ByVal e As System.EventArgs) Handles nudChordAssistant.ValueChanged
         'コレクション処理。
         If nudChordAssistant.Value = 0 Then
             ' A value of 0 (no assistance) is marked with a salmon background.
@@ -588,13 +588,13 @@ Partial Public Class frmBase
     '*************************************************************************************************
 
     Private Sub DeskTopHarmonySiteDToolStripMenuItem_Click(ByVal sender As System.Object, _
-                 ByVal e As System.EventArgs)
+                 ByVal e As System.EventArgs) Handles DeskTopHarmonySiteDToolStripMenuItem.Click
         Dim url As String
         url = "http://www.harmony-product.example" & LangFolder(User.Language) & "/index.html"
         WebSiteOpen(url)
     End Sub
     Private Sub HarmonySiteHToolStripMenuItem_Click(ByVal sender As System.Object, _
-                                        ByVal e As System.EventArgs)
+                                        ByVal e As System.EventArgs) Handles HarmonySiteHToolStripMenuItem.Click
         Dim pgr As New System.Diagnostics.Process
         Dim url As String = _
                 "http://www.harmony-lessons.example/wasei" & LangFolder(User.Language) & "/wasei.html"
@@ -609,26 +609,26 @@ Partial Public Class frmBase
     End Sub
 
     Private Sub NaviToolStripMenuItem_Click(ByVal sender As System.Object, _
-                    ByVal e As System.EventArgs) Handles NaviToolStripBtn.Click
+                    ByVal e As System.EventArgs) Handles NaviToolStripBtn.Click, NaviToolStripMenuItem.Click
         Dim fNavi As New frmNavi
         fNavi.ShowDialog(Me)
     End Sub
 
     Private Sub RemoveLicenseToolStripMenuItem_Click(ByVal sender As System.Object, _
-                            ByVal e As System.EventArgs)
+                            ByVal e As System.EventArgs) Handles RemoveLicenseToolStripMenuItem.Click
         Dim frmLicense As New frmRegist
         ' The "Delete" Tag opens the registration form in removal mode.
         frmLicense.Tag = "Delete"
         frmLicense.ShowDialog()
     End Sub
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' The timer disables itself first so the version check runs only once.
         Timer1.Enabled = False
         VerCheck()
     End Sub
 
     Private Sub lblAddLicense_Click(ByVal sender As System.Object, _
-                                    ByVal e As System.EventArgs)
+                                    ByVal e As System.EventArgs) Handles lblAddLicense.Click
         ' Score.ID must have at least 4 characters or Substring throws. IDs starting with "User"
         ' open the registration form in "User" mode.
         If Score.ID.Substring(0, 4) = "User" Then

@@ -1,6 +1,21 @@
 Partial Class frmBase
     Inherits System.Windows.Forms.Form
 
+    'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Windows フォーム デザイナーで必要です。
+    Private components As System.ComponentModel.IContainer
+
     'メモ: 以下のプロシージャは、Windows フォーム デザイナーで必要です。
     'Windows フォーム デザイナーを使用して変更できます。  
     'コード エディターを使って変更しないでください。
@@ -1134,4 +1149,94 @@ Partial Class frmBase
         Me.PerformLayout()
 
     End Sub
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemNew As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemOpen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItemSave As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemSaveAs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents DeleteFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuPageSetUp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItemExit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SharpUToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FlatDToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents DeleteNoteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TieTToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SelectSToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BassBToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TenorTToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AltoAToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SopranoSToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents FixedLengthFToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CorrectCToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CorrectAllAToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ChordAssistantCToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HiLevelAssistHToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MidLevelAssistMToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LowLevelAssistLToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NoAssistNToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CorrectionLevelLToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RealTimeRToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PackagePToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NoCorrectionNToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PlayPToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PlayTopToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PlayToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PauseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StopToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolTToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OptionOToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpHToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NaviToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NaviToolStripSeparatorMenu As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ContentsCToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents IndexIToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator16 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AddLicenseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RemoveLicenseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator15 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents WebToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeskTopHarmonySiteDToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HarmonySiteHToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AboutAToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
+    Friend WithEvents SplitContainer3 As System.Windows.Forms.SplitContainer
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents lblMessage As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblLink As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblTitle As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents PrgBar As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents lblLicenseMes As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblAddLicense As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents nudChordAssistant As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudCorrection As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripbtnNew As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonOpen As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SaveToolStripSplitButton As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents ToolStripButtonPrintSetUp As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripbtnCorrect As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TieToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SharpToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents FlatToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripBtnDelete As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripBtnPlayTop As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripBtnPlay As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripBtnPause As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
 End Class

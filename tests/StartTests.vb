@@ -1,0 +1,42 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Starts the program's main form once in the test process, the default instance that
+''' My.MyApplication shows, with its panels docked by frmBase_Load. Timer1 (the start check and
+''' the start dialog) is stopped so that no modal dialog waits for a click.
+''' </summary>
+Public Module TestProgram
+    Public Function Base() As frmBase
+        Dim f As frmBase = Global.DeskTopHarmony2._00.My.MyProject.Forms.frmBase
+        If Not f.Visible Then
+            f.Show()
+            f.Timer1.Enabled = False
+            Application.DoEvents()
+        End If
+        Return f
+    End Function
+End Module
+
+Public Class StartTests
+    <Fact>
+    Public Sub ProgramStartsToItsMainWindowAndClosingSavesUser2cfg()
+        Dim cfg As String = Path.Combine(Application.UserAppDataPath, "User2.cfg")
+        Dim domain As AppDomain = AppDomain.CreateDomain("start", Nothing, AppDomain.CurrentDomain.SetupInformation)
+        Try
+            File.Delete(cfg)
+            domain.DoCallBack(AddressOf StartAndClose)
+            Assert.True(CBool(domain.GetData("shown")))
+            Assert.Equal(6, CInt(domain.GetData("panels")))
+            Assert.True(File.Exists(cfg))
+        Finally
+            AppDomain.Unload(domain)
+        End Try
+    End Sub
+
+    Private Shared Sub StartAndClose()
+        Dim f As frmBase = TestProgram.Base()
+        AppDomain.CurrentDomain.SetData("shown", f.Visible)
+        AppDomain.CurrentDomain.SetData("panels", {fMain, fMessage, fIndicator, fControl, fIO, fChord}.Count(Function(p) p.Visible AndAlso p.MdiParent Is f))
+        f.Close()
+    End Sub
+End Class
