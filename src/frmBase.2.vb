@@ -76,34 +76,34 @@ Partial Public Class frmBase
                 ' 1305.6 becomes 1306. The width is set again after the splitters are sized.
                 .Width = ClientRectangle.Width / 10 * 6.8
                 .Height = ClientRectangle.Height * 0.78
-                .MdiParent = Me
+                .TopLevel = False
                 .Parent = SplitContainer3.Panel2
                 .Show()
             End With
             'Page setup and menu lang
             Text = My.Application.Info.Title
             With fMessage
-                .MdiParent = Me
+                .TopLevel = False
                 .Parent = SplitContainer2.Panel2
                 .Show()
             End With
             With fIndicator
-                .MdiParent = Me
+                .TopLevel = False
                 .Parent = SplitContainer3.Panel1
                 .Show()
             End With
             With fControl
-                .MdiParent = Me
+                .TopLevel = False
                 .Parent = SplitContainer1.Panel2
                 .Show()
             End With
             With fIO
-                .MdiParent = Me
+                .TopLevel = False
                 .Parent = SplitContainer1.Panel2
                 .Show()
             End With
             With fChord
-                .MdiParent = Me
+                .TopLevel = False
                 .Parent = SplitContainer3.Panel1
                 .Show()
             End With

@@ -782,7 +782,7 @@ Public Class frmIO
                 .AddToolStripMenuItem.Enabled = True
 
                 .lblTitle.Text = My.Computer.FileSystem.GetName(FileName)
-                .StatusStrip1.Items(1).ToolTipText = FileName
+                .StatusStrip1.Items(2).ToolTipText = FileName
                 .PrgBar.Visible = False
             End With
 

@@ -15,28 +15,36 @@ Public Module TestProgram
         End If
         Return f
     End Function
+
+    ''' <summary>A fresh application domain, in which the program starts anew, as in another run.</summary>
+    Public Function NewRun(ByVal name As String) As AppDomain
+        Dim setup As New AppDomainSetup
+        setup.ApplicationBase = Path.GetDirectoryName(GetType(TestProgram).Assembly.Location)
+        Return AppDomain.CreateDomain(name, Nothing, setup)
+    End Function
 End Module
 
 Public Class StartTests
     <Fact>
     Public Sub ProgramStartsToItsMainWindowAndClosingSavesUser2cfg()
-        Dim cfg As String = Path.Combine(Application.UserAppDataPath, "User2.cfg")
-        Dim domain As AppDomain = AppDomain.CreateDomain("start", Nothing, AppDomain.CurrentDomain.SetupInformation)
+        Dim domain As AppDomain = TestProgram.NewRun("start")
         Try
-            File.Delete(cfg)
             domain.DoCallBack(AddressOf StartAndClose)
             Assert.True(CBool(domain.GetData("shown")))
             Assert.Equal(6, CInt(domain.GetData("panels")))
-            Assert.True(File.Exists(cfg))
+            Assert.True(CBool(domain.GetData("saved")))
         Finally
             AppDomain.Unload(domain)
         End Try
     End Sub
 
     Private Shared Sub StartAndClose()
+        Dim cfg As String = Path.Combine(Application.UserAppDataPath, "User2.cfg")
+        File.Delete(cfg)
         Dim f As frmBase = TestProgram.Base()
         AppDomain.CurrentDomain.SetData("shown", f.Visible)
-        AppDomain.CurrentDomain.SetData("panels", {fMain, fMessage, fIndicator, fControl, fIO, fChord}.Count(Function(p) p.Visible AndAlso p.MdiParent Is f))
+        AppDomain.CurrentDomain.SetData("panels", {fMain, fMessage, fIndicator, fControl, fIO, fChord}.Count(Function(p) p.Visible AndAlso p.TopLevelControl Is f))
         f.Close()
+        AppDomain.CurrentDomain.SetData("saved", File.Exists(cfg))
     End Sub
 End Class

@@ -10,7 +10,7 @@ for p in "$top"/stubs/*/*.vbproj "$top/tests/DeskTopHarmonyTests.vbproj"; do
 done
 runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 export HOME=$(mktemp -d) MONO_IOMAP=all
-xvfb-run -a -s "-screen 0 1600x1000x24" mono "$runner" "$out/DeskTopHarmonyTests.dll" -noshadow -xml "$out/result.xml" "$@"
+xvfb-run -a -s "-screen 0 1600x1000x24" mono "$runner" "$out/DeskTopHarmonyTests.dll" -noshadow -noappdomain -xml "$out/result.xml" "$@"
 code=$?
 python3 - "$out/result.xml" "$code" <<'PY'
 import sys, xml.etree.ElementTree as ET

@@ -17,11 +17,6 @@ Namespace My
 
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()> _
         Protected Overrides Sub OnCreateMainForm()
-            ' frmBase_FormClosing keeps CheckValue from its fourth character on: a value that a settings
-            ' provider stored empty is set back to its default here.
-            If My.Settings.CheckValue Is Nothing OrElse My.Settings.CheckValue.Length < 3 Then
-                My.Settings.CheckValue = "00000000000000"
-            End If
             Me.MainForm = Global.DeskTopHarmony2._00.My.Forms.frmBase
         End Sub
 

@@ -1,0 +1,199 @@
+''' <summary>
+''' The global state as the program's own code uses it: the Score record through frmIO's save and
+''' open, User through User2.cfg at close and start, SaveCheck's answers and the licence table of
+''' frmIO.OpenFiles for a user with no licence.
+''' </summary>
+Public Class GlobalStateTests
+    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "GlobalStateTests")
+
+    Public Sub New()
+        TestProgram.Base()
+        If Directory.Exists(Folder) Then Directory.Delete(Folder, True)
+        Directory.CreateDirectory(Folder)
+    End Sub
+
+    ' A new empty score of one 4/4 bar, made through dlgNew as the New button does.
+    Private Sub NewScore(ByVal Title As String)
+        Dim w As New dlgNew
+        w.Tag = "New"
+        w.Show()
+        w.txtTitle.Text = Title
+        w.nudBars.Value = 1
+        w.OK_Button.PerformClick()
+    End Sub
+
+    ' Saves the open score through frmIO and returns the file.
+    Private Function SaveScore(ByVal Name As String) As String
+        Dim f As String = Path.Combine(Folder, Name)
+        fIO.ExercisesSave(f, False)
+        Assert.True(File.Exists(f))
+        Return f
+    End Function
+
+    ' Answers the next message box with Result; Buttons gets the number of buttons it had.
+    Private Function Answer(ByVal Result As DialogResult, ByVal Check As Func(Of Boolean), ByRef Buttons As Integer) As Boolean
+        Dim n As Integer
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                   If f.Modal Then
+                                       t.Stop()
+                                       n = f.Controls.OfType(Of Button)().Count()
+                                       f.DialogResult = Result
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Dim r As Boolean = Check()
+        t.Dispose()
+        Buttons = n
+        Return r
+    End Function
+
+    <Fact>
+    Public Sub ScoreRoundTripsThroughItsFile()
+        NewScore("Round trip")
+        Score.ID = "Lser_Trial"
+        Score.Tonality(0) = -3
+        Score.IsMinor(0) = True
+        Score.Tempo = 90
+        Score.IntBoolean1 = 111111112
+        Score.CommentURL = "http://lessons.example/comments/0123/page"
+        Score.UnLock = True
+        Dim f As String = SaveScore("round.hmn")
+        Score = New ScoreData
+        fIO.OpenFiles(f)
+        Assert.Equal("Round trip", Score.Title)
+        Assert.Equal("Lser_Trial", Score.ID)
+        Assert.Equal(4, Score.AreaCount)
+        Assert.Equal(-3, Score.Tonality(0))
+        Assert.True(Score.IsMinor(0))
+        Assert.Equal(90, Score.Tempo)
+        Assert.Equal("http://lessons.example/comments/0123/page", Score.CommentURL)
+        Assert.True(Score.UnLock)
+        Assert.False(ScorePlus.ChangeKey)
+        Assert.True(ScorePlus.NotHarmony)
+        Assert.True(IsLicense)
+    End Sub
+
+    <Fact>
+    Public Sub UserRoundTripsThroughUser2cfg()
+        Dim domain As AppDomain = AppDomain.CreateDomain("user", Nothing, AppDomain.CurrentDomain.SetupInformation)
+        Try
+            domain.DoCallBack(AddressOf StartSetUserAndClose)
+            Dim domain2 As AppDomain = AppDomain.CreateDomain("user2", Nothing, AppDomain.CurrentDomain.SetupInformation)
+            Try
+                domain2.DoCallBack(AddressOf StartAndReadUser)
+                Assert.Equal("Composer", CStr(domain2.GetData("copyright")))
+                Assert.Equal(79, CInt(domain2.GetData("soph")))
+                Assert.True(CBool(domain2.GetData("fix")))
+                Assert.Equal("ABC123", CStr(domain2.GetData("id")))
+            Finally
+                AppDomain.Unload(domain2)
+            End Try
+        Finally
+            AppDomain.Unload(domain)
+        End Try
+    End Sub
+
+    Private Shared Sub StartSetUserAndClose()
+        Dim f As frmBase = TestProgram.Base()
+        User.Copyright = "Composer"
+        User.RangeSopH = 79
+        User.FixLength = True
+        User.TextID = "ABC123"
+        f.Close()
+    End Sub
+
+    Private Shared Sub StartAndReadUser()
+        Dim f As frmBase = TestProgram.Base()
+        With AppDomain.CurrentDomain
+            .SetData("copyright", User.Copyright)
+            .SetData("soph", CInt(User.RangeSopH))
+            .SetData("fix", User.FixLength)
+            .SetData("id", User.TextID)
+        End With
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SetAnswerListsAnAnswerFromItsScoreRecord()
+        NewScore("Exercise")
+        Score.ID = "Lser_Trial"
+        Score.FileName = "exercise.hmn"
+        Dim f As String = SaveScore("exercise.hmn")
+        fIO.Build_Panel(Folder)
+        fIO.ExercisesSave(f, True)
+        Assert.Equal(f, Score.Parent)
+        Dim expect As String = fMessage.StringWord(If(Score.Answer = 3, 315, 305 + Score.Answer))
+        Dim pnl As Panel = fIO.pnlBase.Controls.OfType(Of Panel)().Single(Function(p) p.Tag = f)
+        Assert.Contains(pnl.Controls.OfType(Of Label)(), Function(l) l.Text = "Exercise")
+        Dim cmb As ComboBox = pnl.Controls.OfType(Of ComboBox)().Single()
+        Assert.Equal(2, cmb.Items.Count)
+        Assert.EndsWith(" " & expect, CStr(cmb.Items(1)))
+    End Sub
+
+    ' An edited score that can be saved: Yes saves it, No drops the changes, Cancel keeps it open.
+    <Fact>
+    Public Sub SaveCheckYesSavesTheScore()
+        NewScore("Save yes")
+        Score.ID = "Lser_Trial"
+        Score.FileName = "saveyes.hmn"
+        Score.FilePath = SaveScore("saveyes.hmn")
+        IsLicense = True
+        SetEdit(True)
+        Dim n As Integer
+        Assert.True(Answer(DialogResult.Yes, AddressOf SaveCheck, n))
+        Assert.Equal(3, n)
+        Assert.False(IsEdit)
+        Assert.Single(Directory.GetFiles(Path.Combine(Folder, "Answer"), "saveyes_*.hmn"))
+    End Sub
+
+    <Fact>
+    Public Sub SaveCheckNoDropsTheChanges()
+        NewScore("Save no")
+        IsLicense = True
+        SetEdit(True)
+        Dim n As Integer
+        Assert.True(Answer(DialogResult.No, AddressOf SaveCheck, n))
+        Assert.False(IsEdit)
+    End Sub
+
+    <Fact>
+    Public Sub SaveCheckCancelKeepsTheScore()
+        NewScore("Save cancel")
+        IsLicense = True
+        SetEdit(True)
+        Dim n As Integer
+        Assert.False(Answer(DialogResult.Cancel, AddressOf SaveCheck, n))
+        Assert.True(IsEdit)
+    End Sub
+
+    ' Replace_Files refuses a score without a licence, so only closing without saving is offered.
+    <Fact>
+    Public Sub SaveCheckLetsAnUnsavableScoreClose()
+        NewScore("Unlicensed")
+        IsLicense = False
+        SetEdit(True)
+        Dim n As Integer
+        Assert.True(Answer(DialogResult.OK, AddressOf SaveCheck, n))
+        Assert.Equal(2, n)
+        Assert.False(IsEdit)
+    End Sub
+
+    <Theory>
+    <InlineData("Lser_Trial", False, True)>
+    <InlineData("OKEDAWAY", True, True)>
+    <InlineData("OKEDAWAY", False, False)>
+    <InlineData("Lser_TOMBLUES", False, False)>
+    Public Sub OpenFilesLicenceWithoutAnyKey(ByVal ID As String, ByVal IsSample As Boolean, ByVal Licensed As Boolean)
+        NewScore("Licence")
+        Score.ID = ID
+        Score.IsSample = IsSample
+        Dim f As String = SaveScore("licence.hmn")
+        IsLicense = Not Licensed
+        fIO.OpenFiles(f)
+        Assert.Equal(ID, Score.ID)
+        Assert.Equal(Licensed, IsLicense)
+    End Sub
+End Class
