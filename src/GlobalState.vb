@@ -195,7 +195,7 @@ Module GlobalState
 
 #Region "Function"
     'サーバーのフォルダを設定から読む（末尾の / と製品別のフォルダは付けない）
-    Private Function ServerFolder(ByVal Key As String) As String
+    Public Function ServerFolder(ByVal Key As String) As String
         Dim s As String = System.Configuration.ConfigurationManager.AppSettings(Key)
         If s = "" Then s = "http://127.0.0.1:8765"
         Return s
@@ -229,9 +229,16 @@ Module GlobalState
         End Select
     End Function
 
-    '編集中か演奏中かを記録
+    '編集中か演奏中かを記録。未保存の間はタイトルの末尾に * を付ける
     Public Sub SetEdit(ByVal Value As Boolean)
         IsEdit = Value
+        With fBase.lblTitle
+            If Value Then
+                If Right(.Text, 1) <> "*" Then .Text &= "*"
+            ElseIf Right(.Text, 1) = "*" Then
+                .Text = Left(.Text, Len(.Text) - 1)
+            End If
+        End With
     End Sub
 
     '*************************************************************************************************

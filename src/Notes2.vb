@@ -1303,7 +1303,7 @@ Public Class Notes2
         mClickIndex = Index
         SetCurrentNote(Index, True)
         ' Lets MouseUp return the note here when the drop is rejected.
-        UnDoPosition = cNote.Position(Index)
+        UnDoPosition = GetPosition(cNote.LocationX(Index), cNote.LocationY(Index))
         Dim nIndex As Integer
         Dim cNotes As clsNotes
         For mCount As Integer = 1 To colTNotes.Count

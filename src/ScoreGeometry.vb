@@ -681,7 +681,7 @@ Module ScoreGeometry
             Dim KeyLabel As New Label
             With KeyLabel
                 .Tag = nArea
-                .SetBounds(nX - 20, nTop + KeyLabelTop, 40, 14)
+                .SetBounds(nX - 25, nTop + KeyLabelTop, 50, 14)
                 .Font = fLabel
                 .TextAlign = ContentAlignment.MiddleCenter
                 .BackColor = Color.White

@@ -136,19 +136,19 @@ Partial Class dlgNew
         '
         'rbtMajor
         '
-        Me.rbtMajor.AutoSize = True
         Me.rbtMajor.Checked = True
         Me.rbtMajor.Location = New System.Drawing.Point(144, 19)
         Me.rbtMajor.Name = "rbtMajor"
+        Me.rbtMajor.Size = New System.Drawing.Size(84, 20)
         Me.rbtMajor.TabIndex = 1
         Me.rbtMajor.TabStop = True
         Me.rbtMajor.Text = "Major"
         '
         'rbtMinor
         '
-        Me.rbtMinor.AutoSize = True
         Me.rbtMinor.Location = New System.Drawing.Point(234, 19)
         Me.rbtMinor.Name = "rbtMinor"
+        Me.rbtMinor.Size = New System.Drawing.Size(84, 20)
         Me.rbtMinor.TabIndex = 2
         Me.rbtMinor.Text = "Minor"
         '
@@ -243,19 +243,19 @@ Partial Class dlgNew
         '
         'rbtBass
         '
-        Me.rbtBass.AutoSize = True
         Me.rbtBass.Checked = True
         Me.rbtBass.Location = New System.Drawing.Point(8, 19)
         Me.rbtBass.Name = "rbtBass"
+        Me.rbtBass.Size = New System.Drawing.Size(70, 20)
         Me.rbtBass.TabIndex = 0
         Me.rbtBass.TabStop = True
         Me.rbtBass.Text = "Bass"
         '
         'rbtSoprano
         '
-        Me.rbtSoprano.AutoSize = True
         Me.rbtSoprano.Location = New System.Drawing.Point(80, 19)
         Me.rbtSoprano.Name = "rbtSoprano"
+        Me.rbtSoprano.Size = New System.Drawing.Size(76, 20)
         Me.rbtSoprano.TabIndex = 1
         Me.rbtSoprano.Text = "Soprano"
         '

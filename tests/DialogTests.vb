@@ -51,6 +51,7 @@ Public Class DialogTests
             r.txtKey.Text = "ABCD-EFGH-IJKL-MNOP"
             r.btnOK.PerformClick()
             Assert.Equal(fMessage.StringWord(738), r.lblMessage.Text)
+            r.Close()
             Dim s As DeskTopHarmony2._00.My.MySettings = DeskTopHarmony2._00.My.MySettings.Default
             For Each p As String In {"Vol1STD", "Vol1PRO", "Vol1EX", "Vol2STD", "Vol2PRO", "Vol2EX", "Vol3PRO", "CEL01", "CEL02"}
                 Assert.Equal("", s(p & "License"))
@@ -62,6 +63,7 @@ Public Class DialogTests
             u.Tag = "User"
             u.Show()
             u.btnOK.PerformClick()
+            u.Close()
             Assert.False(File.Exists(DocFolderPath & "\LocalLi.txt"))
         Finally
             server.Close()

@@ -78,10 +78,10 @@ Public Class GlobalStateTests
 
     <Fact>
     Public Sub UserRoundTripsThroughUser2cfg()
-        Dim domain As AppDomain = AppDomain.CreateDomain("user", Nothing, AppDomain.CurrentDomain.SetupInformation)
+        Dim domain As AppDomain = TestProgram.NewRun("user")
         Try
             domain.DoCallBack(AddressOf StartSetUserAndClose)
-            Dim domain2 As AppDomain = AppDomain.CreateDomain("user2", Nothing, AppDomain.CurrentDomain.SetupInformation)
+            Dim domain2 As AppDomain = TestProgram.NewRun("user2")
             Try
                 domain2.DoCallBack(AddressOf StartAndReadUser)
                 Assert.Equal("Composer", CStr(domain2.GetData("copyright")))
@@ -167,6 +167,7 @@ Public Class GlobalStateTests
         Dim n As Integer
         Assert.False(Answer(DialogResult.Cancel, AddressOf SaveCheck, n))
         Assert.True(IsEdit)
+        SetEdit(False)
     End Sub
 
     ' Replace_Files refuses a score without a licence, so only closing without saving is offered.

@@ -33,6 +33,10 @@ Public Class ScoreGeometryTests
         Return i
     End Function
 
+    Private Shared Sub Mouse(ByVal Name As String, ByVal Button As MouseButtons, ByVal X As Integer, ByVal Y As Integer)
+        GetType(Control).GetMethod(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(fMain.picScore, New Object() {New MouseEventArgs(Button, 1, X, Y, 0)})
+    End Sub
+
     <Fact>
     Public Sub PositionPitchAndYAgreeInBothStavesAndInSharpAndFlatKeys()
         NewScore(6, -1)
@@ -63,6 +67,39 @@ Public Class ScoreGeometryTests
         Assert.Equal(42S, GetPosition(CShort(66), 4))
         Assert.Equal(14S, GetPosition(CShort(49), 1))
         Assert.Equal("F#4", GetNoteString(66, 1).Substring(0, 5).TrimEnd())
+    End Sub
+
+    <Fact>
+    Public Sub NoteEnteredByMouseLandsOnTheNearestPositionOfItsArea()
+        NewScore(2, -1)
+        IsLicense = True
+        Try
+            Dim X As Integer = NotesAreaX(6) + 3
+            Dim Y As Integer = NotesAreaY(6, 45) + 1
+            Mouse("OnMouseMove", MouseButtons.None, X, Y)
+            Mouse("OnMouseDown", MouseButtons.Left, X, Y)
+            Mouse("OnMouseMove", MouseButtons.Left, X, Y - 4)
+            Mouse("OnMouseUp", MouseButtons.Left, X, Y - 4)
+            Assert.Equal(1, colNotes.Count)
+            Assert.Equal(6, cNote(1))
+            Assert.Equal(46S, cNote.Position(1))
+            Assert.Equal(72S, cNote.PitchNumber(1))
+            ' C6 is above the score's top (A5): no note.
+            Y = NotesAreaY(6, 53)
+            Mouse("OnMouseMove", MouseButtons.None, X, Y)
+            Mouse("OnMouseDown", MouseButtons.Left, X, Y)
+            Assert.Equal(1, colNotes.Count)
+            ' A new note dropped between the staves goes back to where it was made.
+            X = NotesAreaX(7)
+            Y = NotesAreaY(7, 45)
+            Mouse("OnMouseMove", MouseButtons.None, X, Y)
+            Mouse("OnMouseDown", MouseButtons.Left, X, Y)
+            Mouse("OnMouseUp", MouseButtons.Left, X, NotesAreaY(7, 31))
+            Assert.Equal(45S, cNote.Position(2))
+            Assert.Equal(NotesAreaY(7, 45), cNote.LocationY(2))
+        Finally
+            IsLicense = False
+        End Try
     End Sub
 
     <Fact>

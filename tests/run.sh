@@ -10,9 +10,11 @@ for p in "$top"/stubs/*/*.vbproj "$top/tests/DeskTopHarmonyTests.vbproj"; do
 done
 runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 export HOME=$(mktemp -d) MONO_IOMAP=all
+rm -f "$out/result.xml"
+# Mono's WinForms may throw in a finalizer after the run, which spoils the runner's exit code:
+# the result file decides.
 xvfb-run -a -s "-screen 0 1600x1000x24" mono "$runner" "$out/DeskTopHarmonyTests.dll" -noshadow -noappdomain -xml "$out/result.xml" "$@"
-code=$?
-python3 - "$out/result.xml" "$code" <<'PY'
+python3 - "$out/result.xml" <<'PY'
 import sys, xml.etree.ElementTree as ET
 try:
     r = ET.parse(sys.argv[1]).getroot()
@@ -21,5 +23,5 @@ try:
 except Exception:
     passed, failed = 0, 1
 print(f"{passed} passed, {failed} failed")
-sys.exit(0 if passed > 0 and failed == 0 and sys.argv[2] == '0' else 1)
+sys.exit(0 if passed > 0 and failed == 0 else 1)
 PY
