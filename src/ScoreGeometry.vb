@@ -538,6 +538,7 @@ Module ScoreGeometry
         CurInsertArea = 0
         StartPlayArea = 1
         StaticCount = 0
+        SetEdit(False)
         fMain.CurPosIndex = 0
         fMessage.ReMake_Message()
 

@@ -12,8 +12,8 @@ runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.conso
 export HOME=$(mktemp -d) MONO_IOMAP=all
 rm -f "$out/result.xml"
 # Mono's WinForms may throw in a finalizer after the run, which spoils the runner's exit code:
-# the result file decides.
-xvfb-run -a -s "-screen 0 1600x1000x24" mono "$runner" "$out/DeskTopHarmonyTests.dll" -noshadow -noappdomain -xml "$out/result.xml" "$@"
+# the result file decides. A message box left open would wait for ever: the timeout ends the run.
+timeout 1800 xvfb-run -a -s "-screen 0 1600x1000x24" mono "$runner" "$out/DeskTopHarmonyTests.dll" -noshadow -noappdomain -xml "$out/result.xml" "$@"
 python3 - "$out/result.xml" <<'PY'
 import sys, xml.etree.ElementTree as ET
 try:
