@@ -8,6 +8,15 @@ Public Class ChordBox
     Private bArea As Integer
     Private bIndex As Integer
 
+    ''' <summary>
+    ''' Mono reports a leave when the pointer goes onto the open list, and frmMain.ChordBox_MouseLeave
+    ''' would hide the box under its own list. While the list is open the box keeps the pointer.
+    ''' </summary>
+    Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
+        If DroppedDown Then Exit Sub
+        MyBase.OnMouseLeave(e)
+    End Sub
+
     Public Property Area() As Integer
         Get
             Area = bArea

@@ -24,6 +24,16 @@ Public Class ChordLabel
     End Sub
 
     ''' <summary>
+    ''' Mono reports a leave when the label is hidden and shown again under the pointer (as
+    ''' frmMain.ChordLabel_MouseEnter does), and its MouseLeave handler then hides and shows it again,
+    ''' without end. A leave while the shown label still holds the pointer is no leave.
+    ''' </summary>
+    Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
+        If Visible And ClientRectangle.Contains(PointToClient(MousePosition)) Then Exit Sub
+        MyBase.OnMouseLeave(e)
+    End Sub
+
+    ''' <summary>
     ''' Area number; the label is colChordLabel(Area).
     ''' </summary>
     Public Property Area() As Integer
