@@ -303,16 +303,13 @@ Public Class Correct
         If Area < 1 Then Return Pitch
         Dim Bar As Integer = BarsForArea(Area)
         For Index As Integer = 1 To colNotes.Count
-            Dim AreaNote As clsNotes = DirectCast(colNotes(Index), clsNotes)
-            With AreaNote
-                Dim Voice As Short = .Voice(Index)
-                If .Enabled(Index) And Voice >= 1 And Voice <= 4 Then
-                    If .Bar(Index) = Bar And AreaNote(Index) <= Area And AreaNote(Index) >= PitchArea(Voice) Then
-                        PitchArea(Voice) = AreaNote(Index)
-                        Pitch(Voice) = .PitchNumber(Index)
-                    End If
+            Dim Voice As Short = cNote.Voice(Index)
+            If cNote.Enabled(Index) And Voice >= 1 And Voice <= 4 Then
+                If cNote.Bar(Index) = Bar And cNote(Index) <= Area And cNote(Index) >= PitchArea(Voice) Then
+                    PitchArea(Voice) = cNote(Index)
+                    Pitch(Voice) = cNote.PitchNumber(Index)
                 End If
-            End With
+            End If
         Next
         Return Pitch
     End Function

@@ -60,9 +60,9 @@ Module ScoreGeometry
     Private fTime As New Font("mfont3", 24)
 
     ' 幹音のC(0)からB(6)までの半音数、調号の順番(F C G D A E BとB E A D G C F)
-    Private ReadOnly NaturalStep() As Short = {0, 2, 4, 5, 7, 9, 11}
-    Private ReadOnly SharpOrder() As Short = {3, 0, 4, 1, 5, 2, 6}
-    Private ReadOnly FlatOrder() As Short = {6, 2, 5, 1, 4, 0, 3}
+    Public ReadOnly NaturalStep() As Short = {0, 2, 4, 5, 7, 9, 11}
+    Public ReadOnly SharpOrder() As Short = {3, 0, 4, 1, 5, 2, 6}
+    Public ReadOnly FlatOrder() As Short = {6, 2, 5, 1, 4, 0, 3}
     ' 上の譜表の調号のPosition、下の譜表は32を引く
     Private ReadOnly SharpPosition() As Short = {49, 46, 50, 47, 44, 48, 45}
     Private ReadOnly FlatPosition() As Short = {45, 48, 44, 47, 43, 46, 42}

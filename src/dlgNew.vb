@@ -180,8 +180,6 @@ Public Class dlgNew
         Next
         Score_Initialize(fChord.picChord)
         Score_Initialize(fMain.picScore, True)
-        MaxPosition = GetPosition(Score.RangeSopH, 4)
-        MinPosition = GetPosition(Score.RangeBasL, 1)
         frmBase.lblTitle.Text = Score.Title
     End Sub
 

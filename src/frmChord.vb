@@ -1,10 +1,6 @@
 Public Class frmChord
 
-    ' Letters (C = 0 ... B = 6) in the order sharps / flats are added to a key signature.
-    Private ReadOnly SharpLetters() As Integer = {3, 0, 4, 1, 5, 2, 6}
-    Private ReadOnly FlatLetters() As Integer = {6, 2, 5, 1, 4, 0, 3}
-    ' Natural pitch class of each letter, and the scale degree a pitch class above the tonic is written on.
-    Private ReadOnly LetterPitch() As Integer = {0, 2, 4, 5, 7, 9, 11}
+    ' The scale degree a pitch class above the tonic is written on.
     Private ReadOnly Degree() As Integer = {0, 1, 1, 2, 2, 3, 3, 4, 5, 5, 6, 6}
     Private ReadOnly Signs() As String = {"bb", "b", "n", "#", "x"}
     Private ReadOnly SignFont As New Font("Arial", 10)
@@ -54,10 +50,10 @@ Public Class frmChord
                     Dim Pitch As Integer = cChord(n)
                     If Pitch < 0 Or Pitch > 11 Then Continue For
                     Dim Letter As Integer = (TonicLetter + Degree(Pitch)) Mod 7
-                    Dim Accidental As Integer = ((TonicPitch + Pitch - LetterPitch(Letter)) Mod 12 + 18) Mod 12 - 6
+                    Dim Accidental As Integer = ((TonicPitch + Pitch - NaturalStep(Letter)) Mod 12 + 18) Mod 12 - 6
                     Dim KeyAccidental As Integer = 0
-                    If Tonality > 0 AndAlso Array.IndexOf(SharpLetters, Letter) < Tonality Then KeyAccidental = 1
-                    If Tonality < 0 AndAlso Array.IndexOf(FlatLetters, Letter) < -Tonality Then KeyAccidental = -1
+                    If Tonality > 0 AndAlso Array.IndexOf(SharpOrder, CShort(Letter)) < Tonality Then KeyAccidental = 1
+                    If Tonality < 0 AndAlso Array.IndexOf(FlatOrder, CShort(Letter)) < -Tonality Then KeyAccidental = -1
                     Dim Position As Integer
                     If n = 0 Then
                         Position = 21 + Letter - If(Letter >= 3, 7, 0) - 7

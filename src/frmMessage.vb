@@ -17,23 +17,17 @@ Public Class frmMessage
     Private Shared Sub Load_Table()
         Dim NewTable As New Dictionary(Of String, String())
         Try
-            Dim Asm As Reflection.Assembly = GetType(frmMessage).Assembly
-            For Each ResName As String In Asm.GetManifestResourceNames()
-                If ResName.EndsWith("Messages.txt") Then
-                    Using sr As New IO.StreamReader(Asm.GetManifestResourceStream(ResName), System.Text.Encoding.UTF8)
-                        Do While sr.Peek >= 0
-                            Dim sLine As String = sr.ReadLine.TrimEnd(ControlChars.Cr)
-                            Dim Cells() As String = sLine.Split(ControlChars.Tab)
-                            If Not sLine.StartsWith("#") And Cells.Length >= 3 Then
-                                Dim Jp As String = ""
-                                If Cells.Length > 3 Then Jp = Cells(3).Replace("\n", vbCrLf)
-                                NewTable(Cells(0) & Cells(1).Trim) = New String() {Cells(2).Replace("\n", vbCrLf), Jp}
-                            End If
-                        Loop
-                    End Using
-                    Exit For
-                End If
-            Next
+            Using sr As New IO.StreamReader(GetType(frmMessage).Assembly.GetManifestResourceStream("Messages.txt"), System.Text.Encoding.UTF8)
+                Do While sr.Peek >= 0
+                    Dim sLine As String = sr.ReadLine.TrimEnd(ControlChars.Cr)
+                    Dim Cells() As String = sLine.Split(ControlChars.Tab)
+                    If Not sLine.StartsWith("#") And Cells.Length >= 3 Then
+                        Dim Jp As String = ""
+                        If Cells.Length > 3 Then Jp = Cells(3).Replace("\n", vbCrLf)
+                        NewTable(Cells(0) & Cells(1).Trim) = New String() {Cells(2).Replace("\n", vbCrLf), Jp}
+                    End If
+                Loop
+            End Using
         Catch ex As Exception
         End Try
         Table = NewTable
