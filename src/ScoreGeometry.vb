@@ -99,7 +99,7 @@ Module ScoreGeometry
         Return StaffLeft + HeaderWidth + ((Bar - 1) Mod BarsPerRow()) * BarWidth()
     End Function
 
-    Private Function RowTop(ByVal Steps As Integer) As Integer
+    Public Function RowTop(ByVal Steps As Integer) As Integer
         Return TopMargin + (Steps - 1) * RowHeight
     End Function
 

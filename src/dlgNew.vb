@@ -92,6 +92,7 @@ Public Class dlgNew
                 .CorrectionLevel = nudCorrection.Value
                 .ChordAssistant = nudChordAssistant.Value
             End With
+            frmBase.lblTitle.Text = Score.Title
         Else
             BuildScore()
         End If

@@ -1094,6 +1094,7 @@ Partial Class frmBase
         '
         Me.ChangekeyToolStripBtn.Checked = True
         Me.ChangekeyToolStripBtn.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.ChangekeyToolStripBtn.CheckOnClick = True
         Me.ChangekeyToolStripBtn.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.ChangekeyToolStripBtn.Image = CType(resources.GetObject("ChangekeyToolStripBtn.Image"), System.Drawing.Image)
         Me.ChangekeyToolStripBtn.ImageTransparentColor = System.Drawing.Color.Magenta

@@ -1451,7 +1451,7 @@ Public Class frmIO
                     With Panel
                         pnlBase.Controls.Add(Panel)
                         .Parent = pnlBase
-                        .Size = New Size(pnlBase.Width - 20, 50)
+                        .Size = New Size(pnlBase.Width - 20, 56)
                         .Margin = New Padding(2)
                         .BorderStyle = BorderStyle.FixedSingle
                         .BackColor = Color.Lavender
@@ -1466,8 +1466,8 @@ Public Class frmIO
                     With llabel
                         .Parent = Panel
                         .AutoSize = False
-                        .Size = New Size(Panel.Width - 6, 13)
-                        .Location = New Point(2, 2)
+                        .Size = New Size(Panel.Width - 6, 14)
+                        .Location = New Point(2, 1)
                         .BackColor = Color.Lavender
                         .Margin = New Padding(0)
                         .Text = ScorePro.Title
@@ -1854,6 +1854,7 @@ Public Class frmIO
                     End With
                 Next
 
+                UnDoPitchNumber = .PitchNumber(i)
                 Note.FixVoice(p, i)
 
             End With
@@ -1868,6 +1869,7 @@ Public Class frmIO
                     If o = i Then iPaste = i
                 Next
                 If iPaste = 0 Then
+                    UnDoPitchNumber = .PitchNumber(i)
                     iPaste = Note.PasteAfter(i, pctMain)
                     If iPaste > 0 Then
                         colT.Add(iPaste)
@@ -1960,6 +1962,7 @@ Public Class frmIO
             .StepCount = 0
             .StepWidth = 0
             .Title = OldScore.EXName
+            .ID = OldScore.StrID
             .Parent = ""
             .Advice = OldScore.EXAdvice
             .Width = 0

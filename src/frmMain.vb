@@ -570,11 +570,22 @@ Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Up and Down move the current note one position and return True even when nothing moved. Left
-    ''' and Right move the insert point, and Space calls PlayStop_Music. All other keys go to the
-    ''' base class.
+    ''' Up, Down, Left, Right and Space are input keys, so they reach frmMain_KeyDown. All other
+    ''' keys go to the base class.
     ''' </summary>
     Protected Overrides Function IsInputKey(ByVal keyData As System.Windows.Forms.Keys) As Boolean
+        Select Case keyData
+            Case Keys.Up, Keys.Down, Keys.Left, Keys.Right, Keys.Space
+                Return True
+        End Select
+        Return MyBase.IsInputKey(keyData)
+    End Function
+
+    ''' <summary>
+    ''' Up and Down move the current note one position and return True even when nothing moved. Left
+    ''' and Right move the insert point, and Space calls PlayStop_Music. All other keys return False.
+    ''' </summary>
+    Private Function MoveKey(ByVal keyData As System.Windows.Forms.Keys) As Boolean
         If Score.Bars > 0 Then
             If CurNoteIndex > 0 Then
                 Dim picBox As PictureBox = Me.picScore
@@ -654,10 +665,11 @@ Public Class frmMain
             End Select
         End If
         '入力されたキーが通常の入力キーじゃない場合
-        Return MyBase.IsInputKey(keyData)
+        Return False
     End Function
 
     Private Sub frmMain_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+        If MoveKey(e.KeyData) Then Exit Sub
         If Score.Bars > 0 Then
             If CurNoteIndex > 0 Then
                 Dim CurNotePosition As Integer = cNote(CurNoteIndex)

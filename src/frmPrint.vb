@@ -50,7 +50,8 @@ Public Class frmPrint
     End Sub
 
     Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
-        ScoreImage = New Bitmap(flagScore)
+        ' Only the staff rows: the image goes on below the last one with nothing on it.
+        ScoreImage = flagScore.Clone(New Rectangle(0, 0, flagScore.Width, Math.Min(flagScore.Height, RowTop(GetSteps(flagScore.Height) + 1))), flagScore.PixelFormat)
         Using g As Graphics = Graphics.FromImage(ScoreImage)
             For Each cLabel As Label In colChordLabel
                 g.DrawString(cLabel.Text, cLabel.Font, Brushes.Black, New RectangleF(cLabel.Left, cLabel.Top, cLabel.Width, cLabel.Height), StringFormat)

@@ -41,6 +41,35 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub ChangeKeyButtonChecksOnClickAndEditShowsTheNewTitle()
+        TestProgram.Base()
+        With fBase.ChangekeyToolStripBtn
+            .Visible = True
+            .Checked = False
+            .PerformClick()
+            Assert.True(.Checked)
+            Assert.Equal(fMessage.StringDisplay(35), .Text)
+            .PerformClick()
+            Assert.False(.Checked)
+            .Visible = False
+        End With
+        Dim d As New dlgNew
+        d.Tag = "New"
+        d.Show()
+        d.txtTitle.Text = "Before"
+        d.OK_Button.PerformClick()
+        Note.Load("q", NotesAreaX(1), NotesAreaY(1, 46), fMain.picScore, Brushes.Black)
+        Dim w As New dlgNew
+        w.Tag = "Edit"
+        w.Show()
+        Assert.False(w.grpBars.Enabled)
+        w.txtTitle.Text = "After"
+        w.OK_Button.PerformClick()
+        Assert.Equal("After*", fBase.lblTitle.Text)
+        SetEdit(False)
+    End Sub
+
+    <Fact>
     Public Sub RegistrationStoresNothingWhenTheServerRefuses()
         TestProgram.Base()
         Dim server As Net.HttpListener = LocalServer.LocalServer.Start(Path.GetTempPath(), ServerUrl & "/")

@@ -128,6 +128,9 @@ Public Class GlobalStateTests
         Dim expect As String = fMessage.StringWord(If(Score.Answer = 3, 315, 305 + Score.Answer))
         Dim pnl As Panel = fIO.pnlBase.Controls.OfType(Of Panel)().Single(Function(p) p.Tag = f)
         Assert.Contains(pnl.Controls.OfType(Of Label)(), Function(l) l.Text = "Exercise")
+        Assert.Contains(pnl.Controls.OfType(Of Label)(), Function(l) l.Text = "4/4")
+        ' Mono draws no text in a label that is not taller than its font.
+        Assert.All(pnl.Controls.OfType(Of Label)(), Sub(l) Assert.True(l.Height > l.Font.Height, l.Text))
         Dim cmb As ComboBox = pnl.Controls.OfType(Of ComboBox)().Single()
         Assert.Equal(2, cmb.Items.Count)
         Assert.EndsWith(" " & expect, CStr(cmb.Items(1)))
@@ -180,6 +183,53 @@ Public Class GlobalStateTests
         Assert.True(Answer(DialogResult.OK, AddressOf SaveCheck, n))
         Assert.Equal(2, n)
         Assert.False(IsEdit)
+    End Sub
+
+    ' Writes one record of frmIO's old file format as FileGet reads it, field by field in the order
+    ' of its structure; Fields are name and value pairs, the other fields are empty.
+    Private Shared Sub OldRecord(ByVal w As BinaryWriter, ByVal Name As String, ByVal ParamArray Fields() As Object)
+        For Each fi As Reflection.FieldInfo In GetType(frmIO).GetNestedType(Name, Reflection.BindingFlags.NonPublic).GetFields()
+            Dim i As Integer = Array.IndexOf(Fields, fi.Name)
+            Dim v As Object = If(i >= 0, Fields(i + 1), Nothing)
+            Select Case Type.GetTypeCode(fi.FieldType)
+                Case TypeCode.String
+                    w.Write(CShort(Len(v))) : w.Write((CStr(v) & "").ToCharArray())
+                Case TypeCode.Int16 : w.Write(CShort(v))
+                Case TypeCode.Int32 : w.Write(CInt(v))
+                Case TypeCode.Single : w.Write(CSng(v))
+                Case TypeCode.Boolean : w.Write(CShort(CBool(v)))
+            End Select
+        Next
+    End Sub
+
+    ' An old exercise: one 4/4 bar, bass C3 and tenor Ab3 on beat 1, soprano E4 on beat 2.
+    <Fact>
+    Public Sub OldFileImportKeepsEveryPitchAndTheFileID()
+        TestProgram.Base()
+        Score.ID = "User_previous"
+        Dim f As String = Path.Combine(Folder, "old.hm")
+        Using w As New BinaryWriter(File.Create(f))
+            OldRecord(w, "OldFileCheck", "AppTitle", "Old")
+            OldRecord(w, "OldScoreData", "Bars", 1S, "ChordCount", 7S, "EXName", "Old", "StrID", "Lser_Trial", "TimeChild", 4S, "TimeMother", 4S)
+            For Each n As Short() In {New Short() {1, 4, 48}, New Short() {1, 9, 56}, New Short() {2, 22, 64}}
+                OldRecord(w, "OldNoteProperty", "AbsTime", n(0), "AbsNoteNum", n(1), "StdNoteNum", n(2), "Caption", If(n(2) = 48, "Q", "q"), "Tag", "U4", "LinkItem", "0", "Visible", True)
+            Next
+            For Each c As String In {"U0001", "U0002"}
+                OldRecord(w, "OldNoteProperty", "LabelType", 2S, "Tag", c, "LinkItem", "0")
+            Next
+        End Using
+        GetType(frmIO).GetMethod("OpenOldFiles", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(fIO, New Object() {f})
+        Application.OpenForms.OfType(Of dlgNew)().Single().Close()
+        Assert.Equal({48S, 56S, 64S}, Enumerable.Range(1, 3).Select(Function(i) cNote.PitchNumber(i)))
+        Assert.Equal({1S, 2S, 4S}, Enumerable.Range(1, 3).Select(Function(i) cNote.Voice(i)))
+        Assert.Equal("Lser_Trial", Score.ID)
+        ' Saved and opened again, the licence is the one of its ID.
+        Dim saved As String = SaveScore("converted.hmn")
+        Score = New ScoreData
+        IsLicense = False
+        fIO.OpenFiles(saved)
+        Assert.Equal("Lser_Trial", Score.ID)
+        Assert.True(IsLicense)
     End Sub
 
     <Theory>

@@ -118,4 +118,24 @@ Public Class PanelTests
         End Using
     End Sub
 
+    ' A one-row score on a landscape A4 page with one-inch margins, as page setup gives it.
+    <Fact>
+    Public Sub LandscapePrintOfOneRowIsOnePage()
+        TwoBarScore()
+        Dim Doc As Drawing.Printing.PrintDocument = fPrint.PrintDocument1
+        Dim Run As Action(Of String, EventArgs) = Sub(Name, Args) GetType(Drawing.Printing.PrintDocument).GetMethod(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Doc, New Object() {Args})
+        Dim Pages As Integer = 0
+        Dim e As Drawing.Printing.PrintPageEventArgs
+        Run("OnBeginPrint", New Drawing.Printing.PrintEventArgs())
+        Using Page As New Bitmap(1169, 827), g As Graphics = Graphics.FromImage(Page)
+            Do
+                e = New Drawing.Printing.PrintPageEventArgs(g, New Rectangle(100, 100, 969, 627), New Rectangle(0, 0, 1169, 827), Doc.DefaultPageSettings)
+                Run("OnPrintPage", e)
+                Pages += 1
+            Loop While e.HasMorePages And Pages < 5
+        End Using
+        Run("OnEndPrint", New Drawing.Printing.PrintEventArgs())
+        Assert.Equal(1, Pages)
+    End Sub
+
 End Class

@@ -181,4 +181,29 @@ Public Class ScoreGeometryTests
             IsLicense = False
         End Try
     End Sub
+
+    ' Mono asks frmMain.IsInputKey twice for one key press: the key acts once, in KeyDown.
+    <Fact>
+    Public Sub EachArrowKeyPressMovesTheInsertPointOrTheNoteOnce()
+        NewScore(1, 0)
+        IsLicense = True
+        Try
+            Dim Soprano As Integer = AddNote(1, 4, 46)
+            fBase.Voice_Select(3)
+            Assert.Equal(1, CurInsertArea)
+            Note.SetCurrentNote(Soprano, True)
+            Dim IsInputKey As Reflection.MethodInfo = GetType(frmMain).GetMethod("IsInputKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            For Each k As Keys In {Keys.Right, Keys.Up}
+                Assert.True(CBool(IsInputKey.Invoke(fMain, New Object() {k})))
+                Assert.True(CBool(IsInputKey.Invoke(fMain, New Object() {k})))
+                GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(fMain, New Object() {New KeyEventArgs(k)})
+            Next
+            Assert.Equal(2, CurInsertArea)
+            Assert.Equal(47S, cNote.Position(Soprano))
+            Assert.Equal(74S, cNote.PitchNumber(Soprano))
+        Finally
+            fBase.FinishKeyPress()
+            IsLicense = False
+        End Try
+    End Sub
 End Class
