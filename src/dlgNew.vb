@@ -108,12 +108,13 @@ Public Class dlgNew
     End Sub
 
     ''' <summary>
-    ''' Old file: the levels go to the score and to the toolbar, Maximum first as in OpenFiles.
+    ''' Old file: the levels go to the score and to the toolbar, Maximum first as in OpenFiles, and
+    ''' the indicator shows the converted score.
     ''' </summary>
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Score.CorrectionLevel = nudCorrection.Value
         Score.ChordAssistant = nudChordAssistant.Value
-        ShowLevels()
+        ShowScore()
         Me.Close()
     End Sub
 

@@ -1451,7 +1451,7 @@ Public Class frmIO
                     With Panel
                         pnlBase.Controls.Add(Panel)
                         .Parent = pnlBase
-                        .Size = New Size(pnlBase.Width - 20, 56)
+                        .Size = New Size(pnlBase.Width - 20, 68)
                         .Margin = New Padding(2)
                         .BorderStyle = BorderStyle.FixedSingle
                         .BackColor = Color.Lavender
@@ -1466,8 +1466,8 @@ Public Class frmIO
                     With llabel
                         .Parent = Panel
                         .AutoSize = False
-                        .Size = New Size(Panel.Width - 6, 14)
-                        .Location = New Point(2, 1)
+                        .Size = New Size(Panel.Width - 6, 17)
+                        .Location = New Point(2, 0)
                         .BackColor = Color.Lavender
                         .Margin = New Padding(0)
                         .Text = ScorePro.Title
@@ -1484,7 +1484,7 @@ Public Class frmIO
                         .Parent = Panel
                         .AutoSize = False
                         .Size = New Size(58, CInt(Panel.Height / 4))
-                        .Location = New Point(2, 15)
+                        .Location = New Point(2, 17)
                         .BackColor = Color.Lavender
                         .Margin = New Padding(0)
                         .TextAlign = ContentAlignment.MiddleCenter
@@ -1502,7 +1502,7 @@ Public Class frmIO
                         .Parent = Panel
                         .AutoSize = False
                         .Size = New Size(30, CInt(Panel.Height / 4))
-                        .Location = New Point(60, 15)
+                        .Location = New Point(60, 17)
                         .BackColor = Color.Lavender
                         .Margin = New Padding(0)
                         .TextAlign = ContentAlignment.MiddleCenter
@@ -1520,7 +1520,7 @@ Public Class frmIO
                         .Parent = Panel
                         .AutoSize = False
                         .Size = New Size(20, CInt(Panel.Height / 4))
-                        .Location = New Point(90, 15)
+                        .Location = New Point(90, 17)
                         .BackColor = Color.Lavender
                         .Margin = New Padding(0)
                         .TextAlign = ContentAlignment.MiddleCenter
@@ -1540,7 +1540,7 @@ Public Class frmIO
                         .Parent = Panel
                         .AutoSize = False
                         .Size = New Size(10, CInt(Panel.Height / 4))
-                        .Location = New Point(110, 15)
+                        .Location = New Point(110, 17)
                         .BackColor = Color.Lavender
                         .Margin = New Padding(0)
                         .TextAlign = ContentAlignment.MiddleCenter
@@ -1587,7 +1587,7 @@ Public Class frmIO
                         .Parent = Panel
                         .AutoSize = False
                         .Size = New Size(llabel.Width - 118, CInt(Panel.Height / 4))
-                        .Location = New Point(120, 15)
+                        .Location = New Point(120, 17)
                         .BackColor = Color.Lavender
                         .Margin = New Padding(0)
                         .TextAlign = ContentAlignment.MiddleCenter
@@ -1882,10 +1882,10 @@ Public Class frmIO
 
         With frmBase
             If Score.IsExercises Then
-                .nudChordAssistant.Value = CInt(Score.ChordAssistant)
                 .nudChordAssistant.Maximum = CInt(Score.ChordAssistant)
-                .nudCorrection.Value = CInt(Score.CorrectionLevel)
+                .nudChordAssistant.Value = CInt(Score.ChordAssistant)
                 .nudCorrection.Maximum = CInt(Score.CorrectionLevel)
+                .nudCorrection.Value = CInt(Score.CorrectionLevel)
             End If
         End With
 

@@ -514,6 +514,12 @@ Public Class frmMain
             language = 0
         End If
         If index >= 0 Then
+            ' A key of the other mode brings that mode's chords, as dlgNew.BuildScore loads the score's.
+            If BoxTonality(index, 1) <> CShort(Score.IsMinor(0)) Then
+                For i As Integer = 1 To 999
+                    cChord.Load(i - BoxTonality(index, 1) * 1000)
+                Next
+            End If
             ' The key label is shown only when the chosen key differs from the key of the area
             ' before this one.
             If Score.Tonality(KeyBox.Tag - 1) <> BoxTonality(index, 0) Or Score.IsMinor(KeyBox.Tag - 1) <> BoxTonality(index, 1) Then
@@ -525,13 +531,13 @@ Public Class frmMain
             End If
             Dim AreaCount As Integer = Score.AreaCount
             ' Writes the chosen key forward from this area. It stops at the first area that
-            ' already has that key, hiding that area's key label. It also stops at a later area
-            ' whose key label is visible, so a later key change survives.
+            ' already has that key, hiding that area's key label if it is a later area. It also
+            ' stops at a later area whose key label is visible, so a later key change survives.
             For counter As Integer = KeyBox.Tag To AreaCount
 
                 Dim checklabel As Label = DirectCast(colKeyLabel(counter), Label)
                 If Score.Tonality(counter) = BoxTonality(index, 0) And Score.IsMinor(counter) = BoxTonality(index, 1) Then
-                    checklabel.Visible = False
+                    If counter > KeyBox.Tag Then checklabel.Visible = False
                     Exit Sub
                 End If
                 If checklabel.Visible And counter > KeyBox.Tag Then Exit Sub

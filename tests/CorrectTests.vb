@@ -97,6 +97,26 @@ Public Class CorrectTests
         Assert.Equal({4, 21}, Offered.ToArray())
     End Sub
 
+    ' Area 3 of a C major score changed to E minor in its key box (row 4) takes the minor chords;
+    ' E minor chosen there again keeps its key label.
+    <Fact>
+    Public Sub KeyOfTheOtherModeBringsItsChords()
+        NewScore(4, False)
+        IsLicense = True
+        ScorePlus.ChangeKey = True
+        Dim KeyBox As ComboBox = DirectCast(colKeyBox(3), ComboBox)
+        For Pass As Integer = 1 To 2
+            fMain.ChordLabel_Click(colChordLabel(3), New MouseEventArgs(MouseButtons.Right, 1, 2, 2, 0))
+            KeyBox.SelectedIndex = 5
+            fMain.KeyBox_DropDownClosed(KeyBox, EventArgs.Empty)
+        Next
+        Assert.True(DirectCast(colKeyLabel(3), Label).Visible)
+        For Voice As Short = 1 To 4
+            AddNote(3, Voice, {52S, 59S, 67S, 76S}(Voice - 1))
+        Next
+        Assert.Contains(1001, From c As Chord In cCorrect.GetAreaChordCollection(3, 0) Select c.Index)
+    End Sub
+
     <Fact>
     Public Sub ExercisesSaveClassifiesTheAnswer()
         Dim FileName As String = Path.Combine(Path.GetTempPath(), "CorrectTests.hmn")

@@ -129,8 +129,8 @@ Public Class GlobalStateTests
         Dim pnl As Panel = fIO.pnlBase.Controls.OfType(Of Panel)().Single(Function(p) p.Tag = f)
         Assert.Contains(pnl.Controls.OfType(Of Label)(), Function(l) l.Text = "Exercise")
         Assert.Contains(pnl.Controls.OfType(Of Label)(), Function(l) l.Text = "4/4")
-        ' Mono draws no text in a label that is not taller than its font.
-        Assert.All(pnl.Controls.OfType(Of Label)(), Sub(l) Assert.True(l.Height > l.Font.Height, l.Text))
+        ' Mono draws no text in a label lower than the text's line, and Japanese text needs more.
+        Assert.All(pnl.Controls.OfType(Of Label)(), Sub(l) Assert.True(l.Height >= TextRenderer.MeasureText("ハ長調", l.Font).Height, l.Text))
         Dim cmb As ComboBox = pnl.Controls.OfType(Of ComboBox)().Single()
         Assert.Equal(2, cmb.Items.Count)
         Assert.EndsWith(" " & expect, CStr(cmb.Items(1)))
@@ -202,11 +202,11 @@ Public Class GlobalStateTests
         Next
     End Sub
 
-    ' An old exercise: one 4/4 bar, bass C3 and tenor Ab3 on beat 1, soprano E4 on beat 2.
+    ' An old exercise: one 4/4 bar, bass C3 and tenor Ab3 on beat 1, soprano E4 on beat 2. It is
+    ' imported after another score, and again after levels lower than its own were set.
     <Fact>
     Public Sub OldFileImportKeepsEveryPitchAndTheFileID()
-        TestProgram.Base()
-        Score.ID = "User_previous"
+        NewScore("Previous")
         Dim f As String = Path.Combine(Folder, "old.hm")
         Using w As New BinaryWriter(File.Create(f))
             OldRecord(w, "OldFileCheck", "AppTitle", "Old")
@@ -218,7 +218,15 @@ Public Class GlobalStateTests
                 OldRecord(w, "OldNoteProperty", "LabelType", 2S, "Tag", c, "LinkItem", "0")
             Next
         End Using
-        GetType(frmIO).GetMethod("OpenOldFiles", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(fIO, New Object() {f})
+        Dim OpenOldFiles As Reflection.MethodInfo = GetType(frmIO).GetMethod("OpenOldFiles", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        OpenOldFiles.Invoke(fIO, New Object() {f})
+        Dim d As dlgNew = Application.OpenForms.OfType(Of dlgNew)().Single()
+        d.nudCorrection.Value = 1
+        d.nudChordAssistant.Value = 1
+        d.btnOK.PerformClick()
+        Assert.Equal({"Old", "Lser_Trial"}, {fIndicator.lblTitle.Text, fIndicator.txtLicense.Text})
+        Assert.Equal(1, fBase.nudCorrection.Maximum)
+        OpenOldFiles.Invoke(fIO, New Object() {f})
         Application.OpenForms.OfType(Of dlgNew)().Single().Close()
         Assert.Equal({48S, 56S, 64S}, Enumerable.Range(1, 3).Select(Function(i) cNote.PitchNumber(i)))
         Assert.Equal({1S, 2S, 4S}, Enumerable.Range(1, 3).Select(Function(i) cNote.Voice(i)))
