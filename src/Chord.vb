@@ -81,4 +81,13 @@ Public Class Chord
         If Not colChords.Contains(CStr(Index)) Then colChords.Add(c, CStr(Index))
         Return True
     End Function
+
+    ''' <summary>
+    ''' Loads every chord of one mode: numbers 1 - 999 in major, 1001 - 1999 in minor.
+    ''' </summary>
+    Public Sub LoadMode(ByVal Minor As Boolean)
+        For i As Integer = 1 To 999
+            Load(i - CInt(Minor) * 1000)
+        Next
+    End Sub
 End Class

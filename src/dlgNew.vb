@@ -175,11 +175,7 @@ Public Class dlgNew
         End With
         colChords.Clear()
         colChordsPlus.Clear()
-        ' Minor chords are the major numbers + 1000; Load adds only the numbers that are chords.
-        Dim iLoad As Integer = -CInt(Score.IsMinor(0)) * 1000
-        For i As Integer = iLoad + 1 To iLoad + 999
-            cChord.Load(i)
-        Next
+        cChord.LoadMode(Score.IsMinor(0))
         Score_Initialize(fChord.picChord)
         Score_Initialize(fMain.picScore, True)
         frmBase.lblTitle.Text = Score.Title

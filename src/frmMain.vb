@@ -515,11 +515,7 @@ Public Class frmMain
         End If
         If index >= 0 Then
             ' A key of the other mode brings that mode's chords, as dlgNew.BuildScore loads the score's.
-            If BoxTonality(index, 1) <> CShort(Score.IsMinor(0)) Then
-                For i As Integer = 1 To 999
-                    cChord.Load(i - BoxTonality(index, 1) * 1000)
-                Next
-            End If
+            If BoxTonality(index, 1) <> CShort(Score.IsMinor(0)) Then cChord.LoadMode(BoxTonality(index, 1))
             ' The key label is shown only when the chosen key differs from the key of the area
             ' before this one.
             If Score.Tonality(KeyBox.Tag - 1) <> BoxTonality(index, 0) Or Score.IsMinor(KeyBox.Tag - 1) <> BoxTonality(index, 1) Then
