@@ -75,6 +75,7 @@ Partial Class DlgOption
         'cmbLanguage
         '
         Me.cmbLanguage.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmbLanguage.ItemHeight = 17
         Me.cmbLanguage.Items.AddRange(New Object() {"English", "日本語"})
         Me.cmbLanguage.Location = New System.Drawing.Point(150, 12)
         Me.cmbLanguage.Name = "cmbLanguage"
@@ -91,6 +92,7 @@ Partial Class DlgOption
         'cmbLanguageMusical
         '
         Me.cmbLanguageMusical.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmbLanguageMusical.ItemHeight = 17
         Me.cmbLanguageMusical.Location = New System.Drawing.Point(150, 38)
         Me.cmbLanguageMusical.Name = "cmbLanguageMusical"
         Me.cmbLanguageMusical.Size = New System.Drawing.Size(160, 20)

@@ -616,6 +616,7 @@ Module ScoreGeometry
                 .Tag = nArea
                 .DropDownStyle = ComboBoxStyle.DropDownList
                 .Font = fLabel
+                .ItemHeight = 17
                 .SetBounds(nX - 40, nTop + ChordLabelTop, 80, 16)
                 .Visible = False
                 AddHandler .DropDownClosed, AddressOf fMain.KeyBox_DropDownClosed
@@ -644,7 +645,7 @@ Module ScoreGeometry
                 .Bar = BarsForArea(nArea)
                 .Beat = ((nArea - 1) Mod AreasPerBar()) \ nResolution + 1
                 .Steps = nSteps
-                .SetBounds(nX - 15, nTop + ChordLabelTop, 30, 16)
+                .SetBounds(nX - 15, nTop + ChordLabelTop, 30, 17)
                 .DefaultLeft = .Left
                 .DefaultWidth = .Width
                 .Font = fLabel
@@ -682,7 +683,7 @@ Module ScoreGeometry
             Dim KeyLabel As New Label
             With KeyLabel
                 .Tag = nArea
-                .SetBounds(nX - 25, nTop + KeyLabelTop, 50, 14)
+                .SetBounds(nX - 25, nTop + KeyLabelTop, 50, 17)
                 .Font = fLabel
                 .TextAlign = ContentAlignment.MiddleCenter
                 .BackColor = Color.White

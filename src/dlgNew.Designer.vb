@@ -129,6 +129,7 @@ Partial Class dlgNew
         'cmbKey
         '
         Me.cmbKey.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmbKey.ItemHeight = 17
         Me.cmbKey.Location = New System.Drawing.Point(8, 18)
         Me.cmbKey.Name = "cmbKey"
         Me.cmbKey.Size = New System.Drawing.Size(120, 20)

@@ -57,7 +57,7 @@ Partial Class frmControl
         '
         Me.lblProgramChange.Location = New System.Drawing.Point(80, 6)
         Me.lblProgramChange.Name = "lblProgramChange"
-        Me.lblProgramChange.Size = New System.Drawing.Size(80, 14)
+        Me.lblProgramChange.Size = New System.Drawing.Size(80, 15)
         Me.lblProgramChange.TabIndex = 2
         '
         'nudProgramChange

@@ -1572,6 +1572,7 @@ Public Class frmIO
                         .FlatStyle = FlatStyle.Flat
                         .Cursor = Cursors.Hand
                         .DropDownStyle = ComboBoxStyle.DropDownList
+                        .ItemHeight = 17
                         .Tag = i2
                         .Items.Add(fMessage.StringWord(98))
                         colcmbAnswer.Add(cmbAnswer)

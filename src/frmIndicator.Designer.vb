@@ -75,21 +75,21 @@ Partial Class frmIndicator
         Me.lblTitle.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 10.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.lblTitle.Location = New System.Drawing.Point(4, 4)
         Me.lblTitle.Name = "lblTitle"
-        Me.lblTitle.Size = New System.Drawing.Size(226, 16)
+        Me.lblTitle.Size = New System.Drawing.Size(226, 17)
         Me.lblTitle.TabIndex = 0
         '
         'lblKeyCaption
         '
         Me.lblKeyCaption.Location = New System.Drawing.Point(4, 24)
         Me.lblKeyCaption.Name = "lblKeyCaption"
-        Me.lblKeyCaption.Size = New System.Drawing.Size(44, 14)
+        Me.lblKeyCaption.Size = New System.Drawing.Size(44, 15)
         Me.lblKeyCaption.TabIndex = 1
         '
         'lblKeySignature
         '
         Me.lblKeySignature.Location = New System.Drawing.Point(50, 24)
         Me.lblKeySignature.Name = "lblKeySignature"
-        Me.lblKeySignature.Size = New System.Drawing.Size(66, 14)
+        Me.lblKeySignature.Size = New System.Drawing.Size(66, 15)
         Me.lblKeySignature.TabIndex = 2
         Me.lblKeySignature.Visible = False
         '
@@ -97,21 +97,21 @@ Partial Class frmIndicator
         '
         Me.lblBarsCaption.Location = New System.Drawing.Point(120, 24)
         Me.lblBarsCaption.Name = "lblBarsCaption"
-        Me.lblBarsCaption.Size = New System.Drawing.Size(64, 14)
+        Me.lblBarsCaption.Size = New System.Drawing.Size(64, 15)
         Me.lblBarsCaption.TabIndex = 3
         '
         'lblBars
         '
         Me.lblBars.Location = New System.Drawing.Point(186, 24)
         Me.lblBars.Name = "lblBars"
-        Me.lblBars.Size = New System.Drawing.Size(44, 14)
+        Me.lblBars.Size = New System.Drawing.Size(44, 15)
         Me.lblBars.TabIndex = 4
         '
         'lblExercises
         '
         Me.lblExercises.Location = New System.Drawing.Point(4, 42)
         Me.lblExercises.Name = "lblExercises"
-        Me.lblExercises.Size = New System.Drawing.Size(96, 14)
+        Me.lblExercises.Size = New System.Drawing.Size(96, 15)
         Me.lblExercises.TabIndex = 5
         '
         'lblSample
@@ -119,7 +119,7 @@ Partial Class frmIndicator
         Me.lblSample.ForeColor = System.Drawing.Color.Red
         Me.lblSample.Location = New System.Drawing.Point(104, 42)
         Me.lblSample.Name = "lblSample"
-        Me.lblSample.Size = New System.Drawing.Size(60, 14)
+        Me.lblSample.Size = New System.Drawing.Size(60, 15)
         Me.lblSample.TabIndex = 6
         Me.lblSample.Visible = False
         '
@@ -128,7 +128,7 @@ Partial Class frmIndicator
         Me.lblCKey.ForeColor = System.Drawing.Color.Blue
         Me.lblCKey.Location = New System.Drawing.Point(168, 42)
         Me.lblCKey.Name = "lblCKey"
-        Me.lblCKey.Size = New System.Drawing.Size(62, 14)
+        Me.lblCKey.Size = New System.Drawing.Size(62, 15)
         Me.lblCKey.TabIndex = 7
         Me.lblCKey.Visible = False
         '
@@ -136,14 +136,14 @@ Partial Class frmIndicator
         '
         Me.LFName.Location = New System.Drawing.Point(4, 60)
         Me.LFName.Name = "LFName"
-        Me.LFName.Size = New System.Drawing.Size(110, 14)
+        Me.LFName.Size = New System.Drawing.Size(110, 15)
         Me.LFName.TabIndex = 8
         '
         'LFPath
         '
         Me.LFPath.Location = New System.Drawing.Point(120, 60)
         Me.LFPath.Name = "LFPath"
-        Me.LFPath.Size = New System.Drawing.Size(110, 14)
+        Me.LFPath.Size = New System.Drawing.Size(110, 15)
         Me.LFPath.TabIndex = 9
         '
         'lblFilePath
@@ -215,7 +215,7 @@ Partial Class frmIndicator
         '
         Me.lblNote.Location = New System.Drawing.Point(78, 158)
         Me.lblNote.Name = "lblNote"
-        Me.lblNote.Size = New System.Drawing.Size(152, 14)
+        Me.lblNote.Size = New System.Drawing.Size(152, 15)
         Me.lblNote.TabIndex = 17
         '
         'frmIndicator

@@ -13,6 +13,7 @@ Public Class DialogTests
         d.nudResolution.Value = 2
         d.rbtMinor.Checked = True
         d.cmbKey.SelectedIndex = 7 - 2
+        Assert.True(d.cmbKey.ItemHeight >= JapaneseLine(d.cmbKey.Font))
         d.OK_Button.PerformClick()
         Assert.Equal(3, Score.Bars)
         Assert.Equal(18, Score.AreaCount)
@@ -31,6 +32,7 @@ Public Class DialogTests
         Dim o As New DlgOption
         o.Show()
         o.nudSopH.Value = wanted
+        Assert.All({o.cmbLanguage, o.cmbLanguageMusical}, Sub(c) Assert.True(c.ItemHeight >= JapaneseLine(c.Font), c.Name))
         o.OK_Button.PerformClick()
         Dim u As New UserData
         Dim fn As Integer = FreeFile()

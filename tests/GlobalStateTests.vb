@@ -129,9 +129,9 @@ Public Class GlobalStateTests
         Dim pnl As Panel = fIO.pnlBase.Controls.OfType(Of Panel)().Single(Function(p) p.Tag = f)
         Assert.Contains(pnl.Controls.OfType(Of Label)(), Function(l) l.Text = "Exercise")
         Assert.Contains(pnl.Controls.OfType(Of Label)(), Function(l) l.Text = "4/4")
-        ' Mono draws no text in a label lower than the text's line, and Japanese text needs more.
-        Assert.All(pnl.Controls.OfType(Of Label)(), Sub(l) Assert.True(l.Height >= TextRenderer.MeasureText("ハ長調", l.Font).Height, l.Text))
+        Assert.All(pnl.Controls.OfType(Of Label)(), Sub(l) Assert.True(l.Height >= JapaneseLine(l.Font), l.Text))
         Dim cmb As ComboBox = pnl.Controls.OfType(Of ComboBox)().Single()
+        Assert.True(cmb.ItemHeight >= JapaneseLine(cmb.Font))
         Assert.Equal(2, cmb.Items.Count)
         Assert.EndsWith(" " & expect, CStr(cmb.Items(1)))
     End Sub

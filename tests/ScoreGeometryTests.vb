@@ -168,6 +168,8 @@ Public Class ScoreGeometryTests
         Assert.Equal(clrHalfCadence, Restored.BackColor)
         Assert.Equal("", CType(colChordLabel(1), ChordLabel).Text)
         Assert.True(CType(colKeyLabel(5), Label).Visible)
+        Assert.All({Restored, colKeyLabel(5)}, Sub(l) Assert.True(l.Height >= JapaneseLine(l.Font), l.Text))
+        Assert.True(CType(colKeyBox(5), ComboBox).ItemHeight >= JapaneseLine(CType(colKeyBox(5), ComboBox).Font))
         Assert.False(CType(colKeyLabel(4), Label).Visible)
 
         ' A click on a position label reaches frmMain.lblPos_Click: area 3 becomes the insert point.

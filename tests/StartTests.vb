@@ -22,6 +22,11 @@ Public Module TestProgram
         setup.ApplicationBase = Path.GetDirectoryName(GetType(TestProgram).Assembly.Location)
         Return AppDomain.CreateDomain(name, Nothing, setup)
     End Function
+
+    ''' <summary>Mono draws no text in a label or list item lower than the text's line, and Japanese text needs more.</summary>
+    Public Function JapaneseLine(ByVal f As Font) As Integer
+        Return TextRenderer.MeasureText("ハ長調", f).Height
+    End Function
 End Module
 
 Public Class StartTests
@@ -33,6 +38,7 @@ Public Class StartTests
             Assert.True(CBool(domain.GetData("shown")))
             Assert.Equal(6, CInt(domain.GetData("panels")))
             Assert.True(CBool(domain.GetData("saved")))
+            Assert.Equal("", CStr(domain.GetData("low")))
         Finally
             AppDomain.Unload(domain)
         End Try
@@ -44,6 +50,7 @@ Public Class StartTests
         Dim f As frmBase = TestProgram.Base()
         AppDomain.CurrentDomain.SetData("shown", f.Visible)
         AppDomain.CurrentDomain.SetData("panels", {fMain, fMessage, fIndicator, fControl, fIO, fChord}.Count(Function(p) p.Visible AndAlso p.TopLevelControl Is f))
+        AppDomain.CurrentDomain.SetData("low", String.Join(" ", fIndicator.pnlIndicator.Controls.OfType(Of Label).Concat({fControl.lblProgramChange}).Where(Function(l) l.Height < JapaneseLine(l.Font)).Select(Function(l) l.Name)))
         f.Close()
         AppDomain.CurrentDomain.SetData("saved", File.Exists(cfg))
     End Sub
