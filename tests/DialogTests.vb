@@ -14,6 +14,8 @@ Public Class DialogTests
         d.rbtMinor.Checked = True
         d.cmbKey.SelectedIndex = 7 - 2
         Assert.True(d.cmbKey.ItemHeight >= JapaneseLine(d.cmbKey.Font))
+        ' Mono draws a button's caption only where the button is 8 px higher than its line.
+        Assert.All({d.OK_Button, d.Cancel_Button}, Sub(b) Assert.True(b.Height >= JapaneseLine(b.Font) + 8, b.Name))
         d.OK_Button.PerformClick()
         Assert.Equal(3, Score.Bars)
         Assert.Equal(18, Score.AreaCount)
