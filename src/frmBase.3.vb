@@ -526,7 +526,7 @@ Partial Public Class frmBase
                             ByVal e As System.EventArgs) Handles ContentsCToolStripMenuItem.Click
         Try
             ' Failures to open the help file are shown instead of thrown.
-            Help.ShowHelp(Me, HelpFile)
+            Help.ShowHelp(Me, IO.Path.Combine(Application.StartupPath, HelpFile))
         Catch ex As Exception
             MessageBox.Show(ex.Message, fMessage.StringWord(301), _
                                 MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -39,6 +39,7 @@ Public Class StartTests
             Assert.Equal(6, CInt(domain.GetData("panels")))
             Assert.True(CBool(domain.GetData("saved")))
             Assert.Equal("", CStr(domain.GetData("low")))
+            Assert.True(CBool(domain.GetData("help")))
         Finally
             AppDomain.Unload(domain)
         End Try
@@ -51,6 +52,7 @@ Public Class StartTests
         AppDomain.CurrentDomain.SetData("shown", f.Visible)
         AppDomain.CurrentDomain.SetData("panels", {fMain, fMessage, fIndicator, fControl, fIO, fChord}.Count(Function(p) p.Visible AndAlso p.TopLevelControl Is f))
         AppDomain.CurrentDomain.SetData("low", String.Join(" ", fIndicator.pnlIndicator.Controls.OfType(Of Label).Concat({fControl.lblProgramChange}).Where(Function(l) l.Height < JapaneseLine(l.Font)).Select(Function(l) l.Name)))
+        AppDomain.CurrentDomain.SetData("help", File.Exists(Path.Combine(Path.GetDirectoryName(GetType(frmBase).Assembly.Location), HelpFile)))
         f.Close()
         AppDomain.CurrentDomain.SetData("saved", File.Exists(cfg))
     End Sub
