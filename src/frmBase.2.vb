@@ -57,6 +57,7 @@ Partial Public Class frmBase
                 User.AppVersion(3) = vsn.Revision
                 vsn = Nothing
             Catch ex As Exception
+                FileClose(fnum)
                 MessageBox.Show(ex.Message, fMessage.StringWord(301), MessageBoxButtons.OK)
                 ' Rethrown into the outer Catch, which shows the message a second time and
                 ' rethrows again, so Load stops before the panels are laid out.
@@ -313,15 +314,15 @@ Partial Public Class frmBase
                     Try
                         My.Computer.Network.DownloadFile(htpFol & "/version" & Lang & ".txt", Application.UserAppDataPath & "\version.txt")
                         filstr = Application.UserAppDataPath & "\version.txt"
-                        Dim sr As New StreamReader(filstr, System.Text.Encoding.Default)
-                        ' The first five lines of the downloaded file are integers, converted
-                        ' implicitly; a non-numeric line throws and its message goes to the status
-                        ' label through the inner Catch. The sixth line is the web message.
-                        For i As Integer = 0 To 4
-                            msg(i) = sr.ReadLine
-                        Next
-                        WebMessage = sr.ReadLine
-                        sr.Close()
+                        Using sr As New StreamReader(filstr, System.Text.Encoding.Default)
+                            ' The first five lines of the downloaded file are integers, converted
+                            ' implicitly; a non-numeric line throws and its message goes to the status
+                            ' label through the inner Catch. The sixth line is the web message.
+                            For i As Integer = 0 To 4
+                                msg(i) = sr.ReadLine
+                            Next
+                            WebMessage = sr.ReadLine
+                        End Using
                         ' A message equal to the one stored last time is dropped, so a notice is
                         ' shown once; it is stored only when it is actually displayed at the end
                         ' of VerCheck.
@@ -487,6 +488,7 @@ Partial Public Class frmBase
                     ' the copy is done.
                     WorkerFinish = False
                     RunWork = False
+                    CopyError = ""
                     BackgroundWorker1.RunWorkerAsync()
                     Dim j As Integer = 0
                     Dim Splashmsg As String = SplashMessage
@@ -503,6 +505,7 @@ Partial Public Class frmBase
                         End If
                         Splashmsg &= "."
                         j += 1
+                        i += 1
                         lblMessage.Text = Splashmsg
                         StatusStrip1.Refresh()
                         If j > 5 Then
@@ -516,6 +519,7 @@ Partial Public Class frmBase
                             Exit Do
                         End If
                     Loop
+                    If CopyError <> "" Then ExercisesCopy = CopyError
                 End If
             Else
                 ExercisesCopy = "Not found"
@@ -527,13 +531,16 @@ Partial Public Class frmBase
         End Try
     End Function
 
+    ' The copy error met by DoWork, which ExercisesCopy returns.
+    Private CopyError As String
+
     Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         RunWork = True
         Try
-            ' Any copy error is dropped here, so the waiting loop sees the same RunWork = False as
-            ' after a finished copy and the caller gets an empty result.
+            ' A copy error is kept in CopyError; the waiting loop sees RunWork = False either way.
             My.Computer.FileSystem.CopyDirectory(SourceFol, DestinationFol, True)
         Catch ex As Exception
+            CopyError = ex.Message
         End Try
         RunWork = False
     End Sub
@@ -547,6 +554,7 @@ Partial Public Class frmBase
             Dim w As New dlgNew
             w.Tag = "New"
             w.ShowDialog(Me)
+            w.Dispose()
             fMain.Select()
         End If
     End Sub

@@ -65,10 +65,12 @@ Partial Public Class frmBase
             Dim ind As Integer
             ind = FixVoicesAll(Voice)
             If ind = 0 Then
+                ' Read before FinishKeyPress clears Tag: selecting the voice in entry ends the entry.
+                Dim Active As Boolean = (fIndicator.lblVoice.Tag = Voice)
                 FinishKeyPress()
                 Dim lblPos As Label
                 lblPos = fIndicator.lblVoice
-                If lblPos.Tag = Voice Then Return
+                If Active Then Return
                 lblPos.Text = fMessage.StringWord(Voice + 103)
                 lblPos.Visible = True
                 lblPos.Tag = Voice

@@ -192,7 +192,8 @@ Public Class frmMain
             ' Tag records the chord's position in colBoxItem. ChordLabel_Click uses it as the
             ' box's SelectedIndex, and ChordBox_DropDownClosed reads colBoxItem(.Tag) back, so the
             ' box items and colBoxItem must stay in the same order. When the chord is not found,
-            ' Tag keeps its old value.
+            ' Tag is 0, the blank item.
+            .Tag = 0
             If .ChordIndex > 0 Then
                 For Counter As Integer = 1 To colBoxItem.Count
                     If .ChordIndex = colBoxItem(Counter) Then
@@ -995,6 +996,7 @@ Public Class frmMain
                 Dim newform As New dlgNew
                 newform.Tag = "New"
                 newform.ShowDialog(Me)
+                newform.Dispose()
             Else
                 Index = Note.GetIndex(e.X, e.Y)
                 If e.Button = Windows.Forms.MouseButtons.Left Then

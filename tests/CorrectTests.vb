@@ -92,9 +92,31 @@ Public Class CorrectTests
     <Fact>
     Public Sub BassExerciseOffersOnlyChordsOnTheGivenBass()
         NewScore(1, True)
-        AddNote(1, 1, 43)
+        Dim Bass As Integer = AddNote(1, 1, 43)
         Dim Offered = From c As Chord In cCorrect.GetAreaChordCollection(1, 1) Select c.Index
         Assert.Equal({4, 21}, Offered.ToArray())
+        ' V chosen in the chord box is not offered once the bass moves to C: the box, opened and
+        ' closed again, must not put the chord now at V's place on the label.
+        Dim Label As ChordLabel = colChordLabel(1)
+        Dim Box As ChordBox = colChordBox(1)
+        Dim Level As Decimal = fBase.nudChordAssistant.Value
+        IsLicense = True
+        Try
+            fBase.nudChordAssistant.Value = 1
+            fMain.ChordLabel_Click(Label, New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
+            Box.SelectedIndex = 1
+            fMain.ChordBox_DropDownClosed(Box, EventArgs.Empty)
+            Assert.Equal(4, Label.ChordIndex)
+            cNote.PitchNumber(Bass) = 48
+            fMain.ChordLabel_Click(Label, New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
+            Assert.True(Box.Items.Count > 1)
+            fMain.ChordBox_DropDownClosed(Box, EventArgs.Empty)
+            Assert.Equal(0, Label.ChordIndex)
+        Finally
+            Box.DroppedDown = False
+            fBase.nudChordAssistant.Value = Level
+            IsLicense = False
+        End Try
     End Sub
 
     ' Area 3 of a C major score changed to E minor in its key box (row 4) takes the minor chords;
