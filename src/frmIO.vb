@@ -426,6 +426,7 @@ Public Class frmIO
                     End If
                     User.OpenFilePath = minfo.DirectoryName
                     PanelReset()
+                    Return True
                 End If
             End With
 
@@ -584,7 +585,7 @@ Public Class frmIO
                     For Each f As String In My.Computer.FileSystem.GetFiles(sAnswerFile, FileIO.SearchOption.SearchTopLevelOnly, "*.hmn")
                         Dim miinfo As New IO.FileInfo(f)
                         Dim NameStandard As String = miinfo.Name
-                        If NameStandard.Substring(0, NameStandard.Length - 9) & ".hmn" = Score.FileName Then
+                        If NameStandard.Length >= 9 AndAlso NameStandard.Substring(0, NameStandard.Length - 9) & ".hmn" = Score.FileName Then
                             Dim num As String = NameStandard.Substring(NameStandard.Length - 8, 4)
                             If IsNumeric(num) Then
                                 si = CInt(num)
@@ -592,7 +593,7 @@ Public Class frmIO
 
                             End If
                         Else
-                            If NameStandard.Substring(0, NameStandard.Length - 7) & ".hmn" = Score.FileName Then
+                            If NameStandard.Length >= 7 AndAlso NameStandard.Substring(0, NameStandard.Length - 7) & ".hmn" = Score.FileName Then
                                 Dim num As String = NameStandard.Substring(NameStandard.Length - 6, 2)
                                 If IsNumeric(num) Then
                                     si = CInt(num)
@@ -675,18 +676,24 @@ Public Class frmIO
 
                 MsgBox(fMessage.StringWord(325))
                 FileClose()
+                fMain.picScore.Visible = True
+                Me.Cursor = Cursors.Default
                 Exit Sub
 
             ElseIf AppInfo.ProductVersion > 2 Then
 
                 MsgBox(fMessage.StringWord(326)) 'フォーマットが違います
                 FileClose()
+                fMain.picScore.Visible = True
+                Me.Cursor = Cursors.Default
                 Exit Sub
 
             ElseIf AppInfo.FileVersion > 1 Then
 
                 MsgBox(fMessage.StringWord(327)) 'バージョンが違います。
                 FileClose()
+                fMain.picScore.Visible = True
+                Me.Cursor = Cursors.Default
                 Exit Sub
 
             End If
@@ -1009,6 +1016,7 @@ Public Class frmIO
 
         Catch ex As Exception
 
+            FileClose()
             MessageBox.Show(ex.Message)
 
         End Try
@@ -1322,9 +1330,9 @@ Public Class frmIO
                 Dim s As String = mybinfo.Name
                 Dim si As Short = 0
 
-                If IsNumeric(s.Substring(s.Length - 8, 4)) Then
+                If s.Length >= 9 AndAlso IsNumeric(s.Substring(s.Length - 8, 4)) Then
                     If s.Substring(0, s.Length - 9) & ".hmn" = minfo.Name Then si = 9
-                ElseIf IsNumeric(s.Substring(s.Length - 6, 2)) Then
+                ElseIf s.Length >= 7 AndAlso IsNumeric(s.Substring(s.Length - 6, 2)) Then
                     If s.Substring(0, s.Length - 7) & ".hmn" = minfo.Name Then si = 7
                 End If
                 If minfo.Name = mybinfo.Name.Substring(0, mybinfo.Name.Length - si) & ".hmn" Then
@@ -1351,9 +1359,12 @@ Public Class frmIO
                             Dim sAnswerL As String = ""
                             Dim FFileNumber As Integer = FreeFile()
                             FileOpen(FFileNumber, myAnswerFile.MyPathName, OpenMode.Binary)
-                            FileGet(FFileNumber, AppInfo)
-                            FileGet(FFileNumber, ScorePro)
-                            FileClose()
+                            Try
+                                FileGet(FFileNumber, AppInfo)
+                                FileGet(FFileNumber, ScorePro)
+                            Finally
+                                FileClose()
+                            End Try
 
                             Select Case ScorePro.Answer
                                 Case 0
@@ -1621,6 +1632,7 @@ Public Class frmIO
 
         Finally
 
+            FileClose()
             frmBase.PrgBar.Visible = False
             Cursor = Cursors.Default
             pnlBase.Visible = True
@@ -1766,35 +1778,38 @@ Public Class frmIO
         System.IO.File.SetAttributes(fName, fi)
 
 
-        FileOpen(FileNumber, fName, OpenMode.Binary)
-
-        FileGet(FileNumber, OldfCheck)
-        FileGet(FileNumber, OldScore)
-
-        colChords.Clear()
-        colOldChord.Clear()
-        colOldNotes.Clear()
-        GetOldScore(fName)
-
-        Score_Initialize(fChord.picChord)
-
-        Score_Initialize(fMain.picScore, True)
-
-        Score.FilePath = fName
         Dim TempFix As Boolean = User.FixLength
+        FileOpen(FileNumber, fName, OpenMode.Binary)
+        Try
+
+            FileGet(FileNumber, OldfCheck)
+            FileGet(FileNumber, OldScore)
+
+            colChords.Clear()
+            colOldChord.Clear()
+            colOldNotes.Clear()
+            GetOldScore(fName)
+
+            Score_Initialize(fChord.picChord)
+
+            Score_Initialize(fMain.picScore, True)
+
+            Score.FilePath = fName
 
 
-        While Seek(FileNumber) < My.Computer.FileSystem.GetFileInfo(fName).Length
+            While Seek(FileNumber) < My.Computer.FileSystem.GetFileInfo(fName).Length
 
-            FileGet(FileNumber, OldProp)
+                FileGet(FileNumber, OldProp)
 
-            GetOldNotes()
-        End While
+                GetOldNotes()
+            End While
 
-        FileClose(FileNumber)
-        fi = System.IO.File.GetAttributes(fName)
-        fi = fi Or System.IO.FileAttributes.ReadOnly
-        System.IO.File.SetAttributes(fName, fi)
+        Finally
+            FileClose(FileNumber)
+            fi = System.IO.File.GetAttributes(fName)
+            fi = fi Or System.IO.FileAttributes.ReadOnly
+            System.IO.File.SetAttributes(fName, fi)
+        End Try
 
         Dim p As Short = (CShort(Score.IsBase(0)) + 1) * 3 + 1
         Dim s As Short = 0
@@ -1866,6 +1881,7 @@ Public Class frmIO
         For i As Integer = 1 To colNotes.Count
 
             With CType(colNotes(i), clsNotes)
+                iPaste = 0
                 For Each o As Object In colT
                     If o = i Then iPaste = i
                 Next

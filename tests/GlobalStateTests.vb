@@ -202,8 +202,9 @@ Public Class GlobalStateTests
         Next
     End Sub
 
-    ' An old exercise: one 4/4 bar, bass C3 and tenor Ab3 on beat 1, soprano E4 on beat 2. It is
-    ' imported after another score, and again after levels lower than its own were set.
+    ' An old exercise: one 4/4 bar, bass C3 and tenor Ab3 on beat 1, soprano E4 on beat 2, then a
+    ' second apart alto D4 on beat 2 and alto D4 and soprano E4 on beat 1. It is imported after
+    ' another score, and again after levels lower than its own were set.
     <Fact>
     Public Sub OldFileImportKeepsEveryPitchAndTheFileID()
         NewScore("Previous")
@@ -211,8 +212,8 @@ Public Class GlobalStateTests
         Using w As New BinaryWriter(File.Create(f))
             OldRecord(w, "OldFileCheck", "AppTitle", "Old")
             OldRecord(w, "OldScoreData", "Bars", 1S, "ChordCount", 7S, "EXName", "Old", "StrID", "Lser_Trial", "TimeChild", 4S, "TimeMother", 4S)
-            For Each n As Short() In {New Short() {1, 4, 48}, New Short() {1, 9, 56}, New Short() {2, 22, 64}}
-                OldRecord(w, "OldNoteProperty", "AbsTime", n(0), "AbsNoteNum", n(1), "StdNoteNum", n(2), "Caption", If(n(2) = 48, "Q", "q"), "Tag", "U4", "LinkItem", "0", "Visible", True)
+            For Each n As Short() In {New Short() {1, 4, 48}, New Short() {1, 9, 56}, New Short() {2, 22, 64}, New Short() {2, 21, 62}, New Short() {1, 21, 62}, New Short() {1, 22, 64}}
+                OldRecord(w, "OldNoteProperty", "AbsTime", n(0), "AbsNoteNum", n(1), "StdNoteNum", n(2), "Caption", If(n(2) = 56 Or n(2) = 64, "q", "Q"), "Tag", "U4", "LinkItem", "0", "Visible", True)
             Next
             For Each c As String In {"U0001", "U0002"}
                 OldRecord(w, "OldNoteProperty", "LabelType", 2S, "Tag", c, "LinkItem", "0")
@@ -230,6 +231,8 @@ Public Class GlobalStateTests
         Application.OpenForms.OfType(Of dlgNew)().Single().Close()
         Assert.Equal({48S, 56S, 64S}, Enumerable.Range(1, 3).Select(Function(i) cNote.PitchNumber(i)))
         Assert.Equal({1S, 2S, 4S}, Enumerable.Range(1, 3).Select(Function(i) cNote.Voice(i)))
+        ' Each pair a second apart is set side by side, the one after the first pair too.
+        Assert.Equal({4, 3, 6, 5}, Enumerable.Range(3, 4).Select(Function(i) cNote.Layer(i)))
         Assert.Equal("Lser_Trial", Score.ID)
         ' Saved and opened again, the licence is the one of its ID.
         Dim saved As String = SaveScore("converted.hmn")
