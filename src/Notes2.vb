@@ -1155,7 +1155,7 @@ Public Class Notes2
             If Not .Visible(Index) = Value Then
                 Canvas = fMain.picScore
 
-                nNoteName = colNotes.Item(mClickIndex).nNotesName
+                nNoteName = .NotesName(Index)
 
                 If Value Then
                     nLocationX = .LocationX(Index)
@@ -1915,15 +1915,17 @@ Public Class Notes2
                         cSharpFlat.HalfMove(nSharpFlat.Index, nSharpFlat.LocationX - nSlide, nSharpFlat.LocationY, nSharpFlat.Parent)
                     End If
                     nSlide = nSlide * -1
-                    If nHalfCheck > 0 Then
-                        nSharpFlat = colSharpFlat.Item(.LinkItem(Index))
-                        cSharpFlat.HalfMove(nSharpFlat.Index, nSharpFlat.LocationX + nSlideStep, nSharpFlat.LocationY, nSharpFlat.Parent)
-                    End If
+                End If
+                If nHalfCheck > 0 Then
+                    nSharpFlat = colSharpFlat.Item(.LinkItem(Index))
+                    cSharpFlat.HalfMove(nSharpFlat.Index, nSharpFlat.LocationX + nSlideStep * 0.5, nSharpFlat.LocationY, nSharpFlat.Parent)
                 End If
 
                 ' The partner stores the full nSlide and this note half of nSlideStep, the amounts
                 ' actually applied, so subtracting Slide from LocationX undoes both.
                 .LocationX(nLayerIndex) = .LocationX(nLayerIndex) + nSlide
+                tX = .LocationX(nLayerIndex)
+                tY = .LocationY(nLayerIndex)
                 nVoiceA = .Voice(nLayerIndex)
                 Note_PreSet(nLayerIndex, .Voice(nLayerIndex))
                 .Slide(nLayerIndex) = nSlide
@@ -2229,6 +2231,7 @@ Public Class Notes2
                 ' position and carries an accidental. nPitchNumber here tracks an Item value, not
                 ' a pitch.
                 nHalfIndex = 0
+                nPitchNumber = 0
                 For nCount As Integer = 1 To colTNotes.Count
                     Dim cNotes As clsNotes = colTNotes.Item(nCount)
                     Dim nIndex As Integer = colTNotesIndex.Item(nCount)
@@ -2371,6 +2374,7 @@ Public Class Notes2
             flagGraphics.DrawArc(Pen, nSS, nArcY, nW, nH, nSA * nInt2, nAngle1 * nInt2)
 
         End If
+        Pen.Dispose()
 
         Canvas.BackgroundImage = flagScore
         Canvas.Invalidate()

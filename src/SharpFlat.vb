@@ -440,6 +440,7 @@ Public Class SharpFlat
             Canvas.Invalidate()
         Else : xPictureBox.DrawString(StringName, fNote, Color, xLayout, StringFormat)
         End If
+        xPictureBox.Dispose()
     End Sub
     ''' <summary>
     ''' Erases first, while the sign is still enabled and linked. It then disables the sign and
@@ -464,8 +465,8 @@ Public Class SharpFlat
         Dim xSharpFlatItem As SharpFlat = colSharpFlat.Item(Index)
         xSharpFlatItem.Enabled = False
         ' A later sign was shifted left to avoid this one. With this one gone, that sign goes back
-        ' to its note's location.
-        If xSharpFlatItem.Layer > 0 Then
+        ' to its note's location, unless it was deleted first.
+        If xSharpFlatItem.Layer > 0 AndAlso colSharpFlat.Item(xSharpFlatItem.Layer).Enabled Then
             Dim xSharpFlat As SharpFlat = colSharpFlat.Item(xSharpFlatItem.Layer)
             Dim X As Single = cNote.LocationX(xSharpFlat.LinkNote)
             Dim Y As Single = cNote.LocationY(xSharpFlat.LinkNote)
@@ -480,7 +481,9 @@ Public Class SharpFlat
                 xCount = xCount + 1
                 If xSharp.Enabled(xCount) And xSharp.LinkOther(xCount) = Index Then
                     xLiedText = colNotes.Item(1)
-                    Dim xCountLied As Integer
+                    xLinkItem = 0
+                    xNoteIndex = 0
+                    Dim xCountLied As Integer = 0
                     For Each xStandState In colNotes
                         xCountLied = xCountLied + 1
                         If xCountLied <= colNotes.Count Then

@@ -104,6 +104,74 @@ Public Class ModelTests
     End Sub
 
     <Fact>
+    Public Sub DeletingASignRelinksEachLaterNoteToItsOwnNearestEarlierSign()
+        NewScore(False)
+        ' Soprano notes entered in areas 4, 3 and 1, then alto in areas 2 and 3, all on position 43.
+        Dim d As Integer = AddNote(4, 43, 4)
+        Dim c As Integer = AddNote(3, 43, 4)
+        Dim a As Integer = AddNote(1, 43, 4)
+        Dim h As Integer = AddNote(2, 43, 3)
+        Dim g As Integer = AddNote(3, 43, 3)
+        Dim Base As Short = GetPitchNumber(43, False, 1)
+        cSharpFlat.HalfInterval("#", a, 1)
+        cSharpFlat.HalfInterval("#", h, 1)
+        cSharpFlat.HalfInterval("n", g, -1)
+        Assert.Equal(1, cNote.LinkOther(c))
+
+        cSharpFlat.HalfInterval("Default", a, -1)
+
+        Assert.Equal(cNote.LinkItem(g), cNote.LinkOther(d))
+        Assert.Equal(Base, cNote.PitchNumber(d))
+        Assert.Equal(cNote.LinkItem(h), cNote.LinkOther(c))
+        Assert.Equal(CShort(Base + 1), cNote.PitchNumber(c))
+
+        ' Two signs a third apart: the later one is shifted left. Deleted first, it stays where it
+        ' was, undrawn, when the earlier one is deleted.
+        NewScore(False)
+        Dim p As Integer = AddNote(1, 43, 4)
+        Dim q As Integer = AddNote(1, 41, 3)
+        cSharpFlat.HalfInterval("#", p, 1)
+        cSharpFlat.HalfInterval("#", q, 1)
+        Dim Later As SharpFlat = colSharpFlat(2)
+        Assert.Equal(cNote.LocationX(q) - 6, Later.LocationX)
+        cSharpFlat.HalfInterval("Default", q, -1)
+        cSharpFlat.HalfInterval("Default", p, -1)
+        Assert.Equal(cNote.LocationX(q) - 6, Later.LocationX)
+    End Sub
+
+    <Fact>
+    Public Sub NoteDraggedOffItsSignTakesTheEarlierSignOfItsNewLine()
+        NewScore(False)
+        ' Alto: a sharp on 45 in area 1, a sharp on 43 in area 2, and a natural on 43 in area 3,
+        ' which is dragged up to 45.
+        Dim e As Integer = AddNote(1, 45, 3)
+        Dim f As Integer = AddNote(2, 43, 3)
+        Dim x As Integer = AddNote(3, 43, 3)
+        cSharpFlat.HalfInterval("#", e, 1)
+        cSharpFlat.HalfInterval("#", f, 1)
+        cSharpFlat.HalfInterval("n", x, -1)
+        Dim X0 As Single = cNote.LocationX(x)
+        mClickIndex = x
+        Note.MouseDown(X0, cNote.LocationY(x), fMain.picScore, x)
+        Note.MouseMove(X0, NotesAreaY(3, 45), fMain.picScore)
+        Note.MouseUp(X0, NotesAreaY(3, 45), fMain.picScore)
+
+        Assert.Equal(cNote.LinkItem(e), cNote.LinkOther(x))
+        Assert.Equal(cNote.PitchNumber(e), cNote.PitchNumber(x))
+    End Sub
+
+    <Fact>
+    Public Sub NoteIsHiddenAndShownAgainWhenNoNoteIsClicked()
+        Dim Note_Visible As System.Reflection.MethodInfo = GetType(Notes2).GetMethod("Note_Visible", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance)
+        NewScore(False)
+        Dim a As Integer = AddNote(1, 43, 4)
+        Note_Visible.Invoke(Note, New Object() {False, a})
+        Assert.False(cNote.Visible(a))
+        Note_Visible.Invoke(Note, New Object() {True, a})
+        Assert.True(cNote.Visible(a))
+    End Sub
+
+    <Fact>
     Public Sub ChordLoadAddsAKnownChordOnceAndRefusesAnUnknownNumber()
         colChords.Clear()
         Assert.True(cChord.Load(4))
