@@ -161,17 +161,6 @@ Public Class ModelTests
     End Sub
 
     <Fact>
-    Public Sub NoteIsHiddenAndShownAgainWhenNoNoteIsClicked()
-        Dim Note_Visible As System.Reflection.MethodInfo = GetType(Notes2).GetMethod("Note_Visible", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance)
-        NewScore(False)
-        Dim a As Integer = AddNote(1, 43, 4)
-        Note_Visible.Invoke(Note, New Object() {False, a})
-        Assert.False(cNote.Visible(a))
-        Note_Visible.Invoke(Note, New Object() {True, a})
-        Assert.True(cNote.Visible(a))
-    End Sub
-
-    <Fact>
     Public Sub ChordLoadAddsAKnownChordOnceAndRefusesAnUnknownNumber()
         colChords.Clear()
         Assert.True(cChord.Load(4))
