@@ -167,7 +167,6 @@ Public Class Notes2
         Dim nDot As Short
         Dim nVoiceB As Short
         Dim vCount As Short
-        Dim nNameCur As Short
 
         '' 以加倍音符長度3/2倍及雙倍計算
         nVoiceB = ((CInt(Score.IsBase(nNotesIndex)) + 1) * 3 + 1)
@@ -248,13 +247,12 @@ Public Class Notes2
                 GetNoteName = "x"
             Case Else
                 GetNoteName = "W"
-                nNameCur = 1
         End Select
         ' Odd voices take the uppercase form of the head, except whole notes (vCount 1), which
         ' keep "w". Any voice below 1 is drawn as "W" whatever its length. Visual Basic Mod keeps
         ' the sign, so -1 Mod 2 is -1 and never takes the uppercase branch.
         If vCount <> 1 And nVoice Mod 2 = 1 Then
-            GetNoteName = CStr(GetNoteName).ToUpper
+            GetNoteName = GetNoteName.ToUpper
         Else
             If nVoice < 1 Then
                 GetNoteName = "W"
@@ -278,7 +276,6 @@ Public Class Notes2
         Dim nDuration As Single
         Dim nLengthV As Single
         Dim nCount5 As Short
-        Dim nVoiceB As Short
         Dim nCount As Short
         Dim vCount As Short
 
@@ -321,7 +318,6 @@ Public Class Notes2
                     NumberDuration1 = (nLengthV * 10000)
                     If NumberDuration1 = NumberDuration Then
                         vCount = nCount5
-                        nVoiceB = 3
                         Exit For
                     End If
                 Next
@@ -369,10 +365,9 @@ Public Class Notes2
                 GetNoteName = "x"
             Case Else
                 GetNoteName = "W"
-                Dim nNameCur As Short = 1
         End Select
         If vCount <> 1 And Voice Mod 2 = 1 Then
-            GetNoteName = CStr(GetNoteName).ToUpper
+            GetNoteName = GetNoteName.ToUpper
         Else
             If Voice < 1 Then
                 GetNoteName = "W"
@@ -518,7 +513,6 @@ Public Class Notes2
         ' Read first because PreNotesChange below needs the voice the note had.
         Dim Voice As Short = cNote.Voice(Index)
         Dim CurCount As Integer = MaxNotesIndex
-        Dim cClsNote As clsNotes
 
         With cNote
             ' The outgoing tie takes precedence over the incoming one here; Note_Erase below
@@ -540,8 +534,7 @@ Public Class Notes2
 
             ' The layered partner is slid back by its stored Slide and unlinked.
             If .Layer(Index) > 0 Then
-                cClsNote = cNote
-                cClsNote.LocationX(.Layer(Index)) = cClsNote.LocationX(.Layer(Index)) - .Slide(.Layer(Index))
+                .LocationX(.Layer(Index)) = .LocationX(.Layer(Index)) - .Slide(.Layer(Index))
                 .Layer(.Layer(Index)) = 0
                 .Slide(.Layer(Index)) = 0
             End If
@@ -1539,10 +1532,6 @@ Public Class Notes2
     ''' Stores coordinates only; nothing is drawn and layering is untouched.
     ''' </summary>
     Public Sub Move(ByVal Index As Integer, ByVal X As Single, ByVal Y As Single, ByVal Color As Brush)
-        Dim iNoteName As String = cNote.NotesName(Index)
-        Dim Canvas As PictureBox
-        Canvas = fMain.picScore
-
         ' 記錄音符所在之座標
         cNote.LocationX(Index) = X
         cNote.LocationY(Index) = Y
@@ -1748,16 +1737,13 @@ Public Class Notes2
     ''' Paints only the dots and ledger lines, in black, not the head.
     ''' </summary>
     Public Sub Note_PasteB(ByVal Index As Integer)
-        Dim nArea As Integer
         Dim nX As Single = cNote.LocationX(Index)
         Dim nY As Single = cNote.LocationY(Index)
-        Dim nNoteName As String = cNote.NotesName(Index)
         Dim nDot As Short = cNote.Dot(Index)
         Dim Rectangle As Rectangle
         Dim Canvas As PictureBox = fMain.picScore
 
         ' nDot表示附點數
-        nArea = GetAreaNumber(Index)
 
         ' X,Y表示Rectangle的左上角座標
         Rectangle = New Rectangle(nX, nY + 2, 0, 0)
@@ -1867,7 +1853,6 @@ Public Class Notes2
         Dim nVoice As Short
         Dim nHalfCheck As Integer
         Dim nSharpFlat As SharpFlat
-        Dim nVoiceA As Short
         Dim nX As Single = cNote.LocationX(Index)
         Dim nY As Single = cNote.LocationY(Index)
 
@@ -1926,7 +1911,6 @@ Public Class Notes2
                 .LocationX(nLayerIndex) = .LocationX(nLayerIndex) + nSlide
                 tX = .LocationX(nLayerIndex)
                 tY = .LocationY(nLayerIndex)
-                nVoiceA = .Voice(nLayerIndex)
                 Note_PreSet(nLayerIndex, .Voice(nLayerIndex))
                 .Slide(nLayerIndex) = nSlide
                 .Layer(nLayerIndex) = Index
@@ -1967,7 +1951,6 @@ Public Class Notes2
         Dim nVoice As Short
         Dim nHalfCheck As Integer
         Dim nSharpFlat As SharpFlat
-        Dim nVoiceA As Short
         Dim nX As Single = cNote.LocationX(Index)
         Dim nY As Single = cNote.LocationY(Index)
 
@@ -2018,7 +2001,6 @@ Public Class Notes2
 
                 tX = .LocationX(nLayerIndex) + nSlide
                 tY = .LocationY(nLayerIndex)
-                nVoiceA = .Voice(nLayerIndex)
                 Note_PreSet(nLayerIndex, tX, tY, .Voice(nLayerIndex), Canvas)
                 .Slide(nLayerIndex) = nSlide
                 .Layer(nLayerIndex) = Index
@@ -2070,7 +2052,6 @@ Public Class Notes2
         Dim nIndex As Integer
         Dim nLastItem As Short
         Dim nNote As Integer = cNote.Item(Index)
-        Dim nBar As Integer = cNote.Bar(Index)
         ' The note's area within its bar, 1-based; area 1 has no predecessor in the bar.
         Dim nPosition As Integer = (nNote - 1) Mod (Score.TimeSignature_Upper * Score.Resolution) + 1
         Dim nVoice As Short
@@ -2122,7 +2103,6 @@ Public Class Notes2
         Dim nIndex As Integer
         Dim nLastItem As Short
         Dim nNote As Integer = cNote.Item(Index)
-        Dim nBar As Integer = cNote.Bar(Index)
         Dim nPosition As Integer = (nNote - 1) Mod (Score.TimeSignature_Upper * Score.Resolution) + 1
         Dim nVoice As Short
         Dim nX As Single
