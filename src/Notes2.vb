@@ -47,9 +47,9 @@ Public Class Notes2
         ' choice is made first by the range limits, then by other enabled notes in the same area
         ' on the same staff. When nothing decides, it returns -2 (upper) or -1 (lower); (Voice +
         ' 1) \ 2 of a real voice gives the matching magnitude: voices 1 and 2 give 1, voices 3 and
-        ' 4 give 2. As a side effect it can clear FixedVoice. nNoteName is compared with .Item of
+        ' 4 give 2. As a side effect it can clear FixedVoice. nArea is compared with .Item of
         ' the other notes, so only notes in the same area count.
-        Dim nNoteName As Short = cNote(Index)
+        Dim nArea As Short = cNote(Index)
         Dim nPitchNumber As Short = cNote.PitchNumber(Index)
         Dim nPosition As Short = cNote.Position(Index)
 
@@ -67,7 +67,7 @@ Public Class Notes2
                         ' notes match, the last one in colNotes decides, because each match
                         ' overwrites the result.
                         If .Enabled(nIndex) And Not .NoteIndex(nIndex) = Index And .Position(nIndex) > 0 Then
-                            If .Item(nIndex) = nNoteName And .Position(nIndex) >= 35 Then
+                            If .Item(nIndex) = nArea And .Position(nIndex) >= 35 Then
                                 If .Position(nIndex) > nPosition Then
                                     GetVoice = 3
                                 ElseIf .Position(nIndex) < nPosition Then
@@ -102,7 +102,7 @@ Public Class Notes2
                     With cNotes
                         If .Enabled(nIndex) And Not .NoteIndex(nIndex) = Index And .Position(nIndex) > 0 Then
                             ' Lower-staff neighbours count only up to position 28.
-                            If .Item(nIndex) = nNoteName And .Position(nIndex) <= 28 Then
+                            If .Item(nIndex) = nArea And .Position(nIndex) <= 28 Then
                                 If .Position(nIndex) > nPosition Then
                                     GetVoice = 1
                                 ElseIf .Position(nIndex) < nPosition Then
@@ -158,7 +158,7 @@ Public Class Notes2
         ' gives "Q" & 5 & 0 & 0.25 = "Q500.25". The +2 keeps voices from -2 to 4 in one
         ' non-negative digit, so offsets 1, 2 and 3 stay aligned. In this overload the length is
         ' copied from a reference note in the same area, not measured from the note's neighbours.
-        Dim nNotesIndex As Integer = cNote(Index)
+        Dim nArea As Integer = cNote(Index)
         Dim nVoice As Short = GetVoice(Index)
         Dim nDuration As Single
         Dim nCount As Short
@@ -169,14 +169,14 @@ Public Class Notes2
         Dim vCount As Short
 
         '' 以加倍音符長度3/2倍及雙倍計算
-        nVoiceB = ((CInt(Score.IsBase(nNotesIndex)) + 1) * 3 + 1)
+        nVoiceB = ((CInt(Score.IsBase(nArea)) + 1) * 3 + 1)
         ' CInt(True) is -1 in Visual Basic, so the expression above yields 1 when Score.IsBase is
         ' True and 4 when it is False. The first enabled note in this area with that voice
         ' supplies the length.
         For nCount = 1 To colNotes.Count
             Dim cNotes As clsNotes = colNotes.Item(nCount)
             With cNotes
-                If .Enabled(nCount) And .Item(nCount) = nNotesIndex And .Voice(nCount) = nVoiceB Then
+                If .Enabled(nCount) And .Item(nCount) = nArea And .Voice(nCount) = nVoiceB Then
                     nDuration = .Duration(nCount)
                     Exit For
                 End If
@@ -325,20 +325,20 @@ Public Class Notes2
 
             If vCount = 0 Then
                 Dim cNotes As clsNotes
-                Dim nVoiceC As Integer
-                Dim nNotesIndex2 As Integer
+                Dim nTNoteIndex As Integer
+                Dim nArea As Integer
                 If Score.IsExercises Then
                     For nCount = 1 To colTNotes.Count
-                        nVoiceC = colTNotesIndex.Item(nCount)
+                        nTNoteIndex = colTNotesIndex.Item(nCount)
                         cNotes = colTNotes.Item(nCount)
-                        nNotesIndex2 = cNote(Index)
+                        nArea = cNote(Index)
                         With cNotes
                             ' The reference voice is 1 when Score.IsBase is True and 4 when False:
                             ' -1 + 4 - 2 = 1 and 0 + 4 + 0 = 4. colTNotes holds only one bar, so
                             ' SetCurrentNote must have filled it for this note's bar.
-                            If .Item(nVoiceC) = nNotesIndex2 And .Enabled(nVoiceC) And Not .NoteIndex(nVoiceC) = Index And .Voice(nVoiceC) = (CInt(Score.IsBase(nNotesIndex2)) + 4 + CInt(Score.IsBase(nNotesIndex2)) * 2) Then
-                                If Not .Duration(nVoiceC) = nDuration Then
-                                    nDuration = .Duration(nVoiceC)
+                            If .Item(nTNoteIndex) = nArea And .Enabled(nTNoteIndex) And Not .NoteIndex(nTNoteIndex) = Index And .Voice(nTNoteIndex) = (CInt(Score.IsBase(nArea)) + 4 + CInt(Score.IsBase(nArea)) * 2) Then
+                                If Not .Duration(nTNoteIndex) = nDuration Then
+                                    nDuration = .Duration(nTNoteIndex)
                                     Exit For
                                 End If
                             End If
@@ -611,7 +611,6 @@ Public Class Notes2
         Dim tIndex As Integer
         Dim nNameD As Integer
         Dim nAreaNumbers As Short
-        Dim cNote_PaintFlag As Short
         Dim nSingleX As Single
         Dim nSingleY As Single
         Dim nCount4 As Integer
@@ -836,9 +835,9 @@ Public Class Notes2
                     ' A negative voice is passed as 0 so Note_PreSet works the voice out again; a
                     ' positive voice is kept.
                     If .Voice(nCount4) < 0 Then
-                        cNote_PaintFlag = Note_PreSet(.NoteIndex(nCount4), nSingleX, nSingleY, 0, Canvas)
+                        Note_PreSet(.NoteIndex(nCount4), nSingleX, nSingleY, 0, Canvas)
                     Else
-                        cNote_PaintFlag = Note_PreSet(.NoteIndex(nCount4), nSingleX, nSingleY, .Voice(nCount4), Canvas)
+                        Note_PreSet(.NoteIndex(nCount4), nSingleX, nSingleY, .Voice(nCount4), Canvas)
                     End If
                 End If
             End With
@@ -905,7 +904,7 @@ Public Class Notes2
         Dim tIndex As Integer
         Dim nNameD As Integer
         Dim nAreaNumbers As Short
-        Dim cNote_PaintFlag As Short
+        Dim nVoice As Short
         Dim nSingleX As Single
         Dim nSingleY As Single
         Dim nCount4 As Integer
@@ -1102,13 +1101,13 @@ Public Class Notes2
                     nSingleX = .LocationX(nCount4)
                     nSingleY = .LocationY(nCount4)
                     If .Voice(nCount4) < 0 Then
-                        cNote_PaintFlag = Note_PreSet(.NoteIndex(nCount4), nSingleX, nSingleY, 0, Canvas)
+                        nVoice = Note_PreSet(.NoteIndex(nCount4), nSingleX, nSingleY, 0, Canvas)
                     Else
-                        cNote_PaintFlag = Note_PreSet(.NoteIndex(nCount4), nSingleX, nSingleY, .Voice(nCount4), Canvas)
+                        nVoice = Note_PreSet(.NoteIndex(nCount4), nSingleX, nSingleY, .Voice(nCount4), Canvas)
                     End If
                     ' PreNotesChange receives the voice that Note_PreSet just settled on.
                     If PreNotes Then
-                        PreNotesChange(.NoteIndex(nCount4), cNote_PaintFlag, Canvas)
+                        PreNotesChange(.NoteIndex(nCount4), nVoice, Canvas)
                     End If
                 End If
             End With
@@ -1359,7 +1358,7 @@ Public Class Notes2
         ' progress, only StaticCount is reset.
         Dim nIndex As Integer = mClickIndex
         Dim nPosition As Short = GetPosition(X, Y)
-        Dim nNoteName As Integer
+        Dim nArea As Integer
         Dim cNotes As clsNotes
         Dim nSteps As Integer
         Dim mNoteName As Short
@@ -1381,7 +1380,7 @@ Public Class Notes2
         If nIndex > 0 Then
             With cNote
                 ' 可雙層移動
-                nNoteName = .Item(nIndex)
+                nArea = .Item(nIndex)
                 nSteps = .Steps(nIndex)
                 nLocationY = Y
                 nLayer = .Layer(nIndex)
@@ -1398,9 +1397,9 @@ Public Class Notes2
                     Beep()
                 End If
 
-                mNoteName = GetPitchNumber(nPosition, False, nNoteName)
-                bPosition = BadPosition(nPosition, nNoteName, nVoiceB)
-                bPositionUD = BadPositionUD(nPosition, nNoteName, nVoiceB)
+                mNoteName = GetPitchNumber(nPosition, False, nArea)
+                bPosition = BadPosition(nPosition, nArea, nVoiceB)
+                bPositionUD = BadPositionUD(nPosition, nArea, nVoiceB)
                 ' A failed BadPosition or BadPositionUD check returns the note to UnDoPosition
                 ' saved at MouseDown.
                 If bPosition > 0 Or bPositionUD Then
@@ -1428,7 +1427,7 @@ Public Class Notes2
                     End If
                 End If
 
-                .PitchNumber(nIndex) = GetPitchNumber(nPosition, False, nNoteName)
+                .PitchNumber(nIndex) = GetPitchNumber(nPosition, False, nArea)
                 .Position(nIndex) = nPosition
                 .LocationX(nIndex) = X
                 .LocationY(nIndex) = nLocationY
@@ -1477,13 +1476,13 @@ Public Class Notes2
                     Note_Erase(nIndex, False, fMain.picScore)
                 End If
 
-                ' nNoteName holds the area before the drop, so the notes grayed at MouseDown turn
+                ' nArea holds the area before the drop, so the notes grayed at MouseDown turn
                 ' black again.
                 For nCountD = 1 To colTNotes.Count
                     cNotes = colTNotes.Item(nCountD)
                     nTNoteIndexB = colTNotesIndex.Item(nCountD)
                     With cNotes
-                        If .Enabled(nTNoteIndexB) And .Item(nTNoteIndexB) = nNoteName And Not .NoteIndex(nTNoteIndexB) = nIndex Then
+                        If .Enabled(nTNoteIndexB) And .Item(nTNoteIndexB) = nArea And Not .NoteIndex(nTNoteIndexB) = nIndex Then
                             '更改音符為黑色
                             ChangeNotesColor(.NoteIndex(nTNoteIndexB), Brushes.Black, Canvas)
                         End If
@@ -2047,7 +2046,7 @@ Public Class Notes2
 
         ' 找尋清除記號之前的nIndex與發聲數
         Dim cNotes As clsNotes
-        Dim nNoteName As Integer
+        Dim nTNoteIndex As Integer
         Dim nLastV As Integer
         Dim nIndex As Integer
         Dim nLastItem As Short
@@ -2059,13 +2058,13 @@ Public Class Notes2
         If nPosition > 1 Then
             For tCount As Integer = 1 To colTNotes.Count
                 cNotes = colTNotes.Item(tCount)
-                nNoteName = colTNotesIndex.Item(tCount)
+                nTNoteIndex = colTNotesIndex.Item(tCount)
                 With cNotes
                     ' Keeps the largest earlier Item and stops as soon as the directly preceding
                     ' area is found.
-                    If .Item(nNoteName) < nNote And Not .NoteIndex(nNoteName) = Index And .Voice(nNoteName) = Voice And .Item(nNoteName) > nLastItem Then
-                        nLastV = .NoteIndex(nNoteName)
-                        nLastItem = .Item(nNoteName)
+                    If .Item(nTNoteIndex) < nNote And Not .NoteIndex(nTNoteIndex) = Index And .Voice(nTNoteIndex) = Voice And .Item(nTNoteIndex) > nLastItem Then
+                        nLastV = .NoteIndex(nTNoteIndex)
+                        nLastItem = .Item(nTNoteIndex)
                         If nLastItem = nNote - 1 Then Exit For
                     End If
                 End With
@@ -2098,7 +2097,7 @@ Public Class Notes2
 
         ' 找尋清除記號之前的nIndex與發聲數
         Dim cNotes As clsNotes
-        Dim nNoteName As Integer
+        Dim nTNoteIndex As Integer
         Dim nLastV As Integer
         Dim nIndex As Integer
         Dim nLastItem As Short
@@ -2111,11 +2110,11 @@ Public Class Notes2
         If nPosition > 1 Then
             For tCount As Integer = 1 To colTNotes.Count
                 cNotes = colTNotes.Item(tCount)
-                nNoteName = colTNotesIndex.Item(tCount)
+                nTNoteIndex = colTNotesIndex.Item(tCount)
                 With cNotes
-                    If .Item(nNoteName) < nNote And Not .NoteIndex(nNoteName) = Index And .Voice(nNoteName) = Voice And .Item(nNoteName) > nLastItem Then
-                        nLastV = .NoteIndex(nNoteName)
-                        nLastItem = .Item(nNoteName)
+                    If .Item(nTNoteIndex) < nNote And Not .NoteIndex(nTNoteIndex) = Index And .Voice(nTNoteIndex) = Voice And .Item(nTNoteIndex) > nLastItem Then
+                        nLastV = .NoteIndex(nTNoteIndex)
+                        nLastItem = .Item(nTNoteIndex)
                         If nLastItem = nNote - 1 Then Exit For
                     End If
                 End With
@@ -2157,7 +2156,7 @@ Public Class Notes2
     ''' applied to this note, otherwise 0.
     ''' </summary>
     Private Function HalfCheck(ByVal Index As Integer) As Integer
-        Dim nPitchNumber As Short
+        Dim nLastItem As Short
         Dim nHalfIndex As Integer
 
         With cNote
@@ -2175,8 +2174,8 @@ Public Class Notes2
                             Dim nIndex As Integer = colTNotesIndex.Item(nCount)
                             With cNotes
                                 If .Enabled(nIndex) And .Position(nIndex) = cSF.Position And .LinkItem(nIndex) > 0 Then
-                                    If .Item(nIndex) > nPitchNumber And .Item(nIndex) < cNote.Item(Index) Then
-                                        nPitchNumber = .Item(nIndex)
+                                    If .Item(nIndex) > nLastItem And .Item(nIndex) < cNote.Item(Index) Then
+                                        nLastItem = .Item(nIndex)
                                         nHalfIndex = .NoteIndex(nIndex)
                                     End If
                                 End If
@@ -2208,16 +2207,15 @@ Public Class Notes2
                     End If
                 End If
                 ' Looks for the nearest note up to this area in the bar that sits on the same
-                ' position and carries an accidental. nPitchNumber here tracks an Item value, not
-                ' a pitch.
+                ' position and carries an accidental.
                 nHalfIndex = 0
-                nPitchNumber = 0
+                nLastItem = 0
                 For nCount As Integer = 1 To colTNotes.Count
                     Dim cNotes As clsNotes = colTNotes.Item(nCount)
                     Dim nIndex As Integer = colTNotesIndex.Item(nCount)
                     With cNotes
-                        If .Enabled(nIndex) And .Position(nIndex) = cNote.Position(Index) And .LinkItem(nIndex) > 0 And .Item(nIndex) > nPitchNumber And .Item(nIndex) <= cNote.Item(Index) And Not .NoteIndex(nIndex) = cNote.NoteIndex(Index) Then
-                            nPitchNumber = .Item(nIndex)
+                        If .Enabled(nIndex) And .Position(nIndex) = cNote.Position(Index) And .LinkItem(nIndex) > 0 And .Item(nIndex) > nLastItem And .Item(nIndex) <= cNote.Item(Index) And Not .NoteIndex(nIndex) = cNote.NoteIndex(Index) Then
+                            nLastItem = .Item(nIndex)
                             nHalfIndex = .NoteIndex(nIndex)
                         End If
                     End With
