@@ -1745,7 +1745,7 @@ Public Class Notes2
         ' nDot表示附點數
 
         ' X,Y表示Rectangle的左上角座標
-        Rectangle = New Rectangle(nX, nY + 2, 0, 0)
+        Rectangle = New Rectangle(nX, nY + NoteAdjustY, 0, 0)
 
         ' 呼叫副程式Dot_Paint及SubLine,顯示附點和加線
         If nDot > 0 Then
@@ -1777,7 +1777,7 @@ Public Class Notes2
         nArea = GetAreaNumber(Index)
 
         ' X,Y表示Rectangle的左上角座標
-        Rectangle = New Rectangle(nX, nY + 2, 0, 0)
+        Rectangle = New Rectangle(nX, nY + NoteAdjustY, 0, 0)
 
         ' mClickIndex為左鍵所點取的Index,CurArea是目前的量度
 
