@@ -361,12 +361,11 @@ Public Class frmIO
                     If sPacent = "" Then
                         Dim sPath As String = sPathName.Substring(0, sPathName.Length - sFileName.Length) & "Answer"
                         If My.Computer.FileSystem.DirectoryExists(sPath) Then
-                            Dim sc As String = sFileName
                             Dim colC As New Collection
                             For Each f As String In My.Computer.FileSystem.GetFiles(sPath, FileIO.SearchOption.SearchTopLevelOnly, "*.hmn")
                                 Dim minfo As New IO.FileInfo(f)
                                 Dim sname As String = minfo.Name
-                                If sc = sname.Substring(0, sname.Length - 7) & ".hmn" Then colC.Add(f)
+                                If sFileName = sname.Substring(0, sname.Length - 7) & ".hmn" Then colC.Add(f)
                             Next
                             If colC.Count > 0 Then
                                 Dim myres As DialogResult = MessageBox.Show(fMessage.StringWord(471) & colC.Count, fMessage.StringDisplay(78), MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
@@ -623,11 +622,9 @@ Public Class frmIO
                     PitchNoteCount += CurrentArea(i, "PitchNoteCount")
                 Next
 
-                Dim ii As Integer = PitchNoteCount
-
-                If ii = AllCount Then
+                If PitchNoteCount = AllCount Then
                     Score.Answer = 0
-                ElseIf ii = AllCount * 4 Then 'コードのアレンジ
+                ElseIf PitchNoteCount = AllCount * 4 Then 'コードのアレンジ
                     Score.Answer = 2
                 Else
                     Score.Answer = 1
@@ -1717,7 +1714,6 @@ Public Class frmIO
     Private Sub PanelColor(ByVal sender As Object)
 
         Dim p1 As Panel = sender.Parent
-        Dim cmb As ComboBox = p1.Controls("cmbAnswer")
 
         For i As Integer = 1 To colPanel.Count
             Dim p As Panel = CType(colPanel(i), Panel)
@@ -2018,8 +2014,7 @@ Public Class frmIO
 
     Private Function GetOldNotes() As Boolean
 
-        Dim LabelType As Short = OldProp.LabelType
-        Select Case LabelType
+        Select Case OldProp.LabelType
             Case 0
                 MaxNotesIndex += 1
 
@@ -2027,7 +2022,6 @@ Public Class frmIO
                 Dim cNotes As New clsNotes(i)
                 Dim sTag As String = OldProp.Tag
 
-                Dim pctMain As PictureBox = fMain.picScore
                 colNotes.Add( _
                     cNotes, _
                     CStr(i))
@@ -2103,7 +2097,6 @@ Public Class frmIO
         Dim Key As Integer
         Dim Modify As String = ""
         Key = 0
-        Dim Index As Short = CShort(Score.Tonality(Key) * 7 + CInt(Score.IsMinor(Key)) * 3)
         HalfCheck = ""
         For ai As Integer = 0 To 59
             If ArrayTonality(Key, ai) = PitchNumber Then
