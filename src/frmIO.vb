@@ -1196,7 +1196,7 @@ Public Class frmIO
 
     Private Sub SetChordPropaty(ByVal cChord As Chord)
 
-        cPropaty.Index = CInt(cChord.Index)
+        cPropaty.Index = cChord.Index
 
     End Sub
 
@@ -1831,7 +1831,7 @@ Public Class frmIO
                         Case 6 To 9 : cChord.ChordIndex = sIndex + 5
                         Case 10 To 12 : cChord.ChordIndex = sIndex + 11
                     End Select
-                    CType(cChord, Label).Text = fMessage.ChordName(CShort(cChord.ChordIndex))
+                    cChord.Text = fMessage.ChordName(CShort(cChord.ChordIndex))
                     If sChord.Substring(0, 1) = "L" Then
                         cChord.Locked = True
                         cChord.Cursor = Cursors.Default
