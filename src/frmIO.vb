@@ -1469,7 +1469,7 @@ Public Class frmIO
                     colPanel.Add(Panel)
 
                     Dim llabel As New Label
-                    Dim sSubTime As String
+                    Dim sKey As String
 
                     With llabel
                         .Parent = Panel
@@ -1487,7 +1487,7 @@ Public Class frmIO
                     End With
 
                     Dim Key As New Label
-                    sSubTime = fIndicator.KeyString(ScorePro.Tonality(0), ScorePro.IsMinor(0)).Substring(5 * User.LanguageMusical, 5).TrimEnd
+                    sKey = fIndicator.KeyString(ScorePro.Tonality(0), ScorePro.IsMinor(0)).Substring(5 * User.LanguageMusical, 5).TrimEnd
                     With Key
                         .Parent = Panel
                         .AutoSize = False
@@ -1496,11 +1496,11 @@ Public Class frmIO
                         .BackColor = Color.Lavender
                         .Margin = New Padding(0)
                         .TextAlign = ContentAlignment.MiddleCenter
-                        .Text = sSubTime
+                        .Text = sKey
                         .Tag = f
                         AddHandler .DoubleClick, AddressOf Label_DoubleClick
                         AddHandler .Click, AddressOf Label_Click
-                        ToolTipIO.SetToolTip(Key, fMessage.StringWord(215) & sSubTime)
+                        ToolTipIO.SetToolTip(Key, fMessage.StringWord(215) & sKey)
                         .Show()
                     End With
 
