@@ -72,7 +72,7 @@ Public Class frmMain
         Dim CheckChord As Integer
         Dim ChordBox As ChordBox = DirectCast(colChordBox(BoxIndex), ChordBox)
         Dim ChordLabel As ChordLabel = DirectCast(colChordLabel(BoxIndex), ChordLabel)
-        Dim NextChord As Boolean = False
+        Dim ChordListed As Boolean = False
         Dim AreaPitchSequence As Short
         If Score.IsExercises Then
             ' A Boolean converts to -1 for True, so this is 4 - 3 = 1 in a bass exercise and 4
@@ -91,7 +91,7 @@ Public Class frmMain
                         Change_ChordBox(ChordBox, CheckChord, Counter)
                     Next
                     If CheckChord = .ChordIndex Then
-                        NextChord = True
+                        ChordListed = True
                     End If
                 Else
                     Dim AreaChords As Collection = cCorrect.GetAreaChordCollection(Area, AreaPitchSequence)
@@ -148,15 +148,15 @@ Public Class frmMain
                                             End If
                                         Next
                                         If NextArea > 0 Then
-                                            Dim AreaChords1 As New Collection
-                                            AreaChords1 = cCorrect.GetAreaChordCollection(NextArea, AreaPitchSequence)
-                                            If AreaChords1.Count > 0 Then
+                                            Dim NextAreaChords As New Collection
+                                            NextAreaChords = cCorrect.GetAreaChordCollection(NextArea, AreaPitchSequence)
+                                            If NextAreaChords.Count > 0 Then
                                                 ' The candidate is kept if it can lead into at least
                                                 ' one chord found for the next area.
-                                                For NCounter As Integer = 1 To AreaChords1.Count
-                                                    Dim NextAreaChord As Chord = CType(AreaChords1(NCounter), Chord)
-                                                    Dim boxchordindex As Integer = NextAreaChord.Index
-                                                    boxchordsequence = cCorrect.ChordSequence(CheckChord, boxchordindex, .Bar, NextBar, .Beat, NextBeat)
+                                                For NCounter As Integer = 1 To NextAreaChords.Count
+                                                    Dim NextAreaChord As Chord = CType(NextAreaChords(NCounter), Chord)
+                                                    Dim NextAreaChordIndex As Integer = NextAreaChord.Index
+                                                    boxchordsequence = cCorrect.ChordSequence(CheckChord, NextAreaChordIndex, .Bar, NextBar, .Beat, NextBeat)
                                                     If boxchordsequence = 0 Then Exit For
                                                 Next
                                             End If
@@ -167,7 +167,7 @@ Public Class frmMain
                             If boxchordsequence = 0 Then
                                 Change_ChordBox(ChordBox, CheckChord, Counter)
                                 If CheckChord = .ChordIndex Then
-                                    NextChord = True
+                                    ChordListed = True
                                 End If
                             End If
                         Next
@@ -175,7 +175,7 @@ Public Class frmMain
                 End If
                 ' Black when the chosen chord is among the offered ones; otherwise magenta with a
                 ' warning tooltip.
-                If NextChord Then
+                If ChordListed Then
                     ChordColor(ChordLabel, 0)
                 Else
                     ChordColor(ChordLabel, 1)
