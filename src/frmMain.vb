@@ -112,8 +112,7 @@ Public Class frmMain
                                         boxchordsequence = cCorrect.ChordSequence(PreChordIndex, CheckChord, PreBar, .Bar, PreBeat, .Beat)
                                     ElseIf Area > 1 Then
                                         'Previous  Area
-                                        Dim PreAreaChords As New Collection
-                                        PreAreaChords = cCorrect.GetAreaChordCollection(PreChord(Area, 2), AreaPitchSequence)
+                                        Dim PreAreaChords As Collection = cCorrect.GetAreaChordCollection(PreChord(Area, 2), AreaPitchSequence)
                                         If PreAreaChords.Count > 0 Then
                                             ' When the previous area has no chord yet, the
                                             ' candidate is kept if any chord found for that area
@@ -148,8 +147,7 @@ Public Class frmMain
                                             End If
                                         Next
                                         If NextArea > 0 Then
-                                            Dim NextAreaChords As New Collection
-                                            NextAreaChords = cCorrect.GetAreaChordCollection(NextArea, AreaPitchSequence)
+                                            Dim NextAreaChords As Collection = cCorrect.GetAreaChordCollection(NextArea, AreaPitchSequence)
                                             If NextAreaChords.Count > 0 Then
                                                 ' The candidate is kept if it can lead into at least
                                                 ' one chord found for the next area.
