@@ -343,34 +343,34 @@ Public Class frmMain
                             cLabel.Visible = False
                             ' The opposite mode of area 0's key.
                             Dim minor As Boolean = If(Math.Abs(CShort(Score.IsMinor(0))) = 1, False, True)
-                            ' This is +1 for a major key and -1 for a minor one. The "- 3 * momo"
+                            ' This is +1 for a major key and -1 for a minor one. The "- 3 * ModeSign"
                             ' rows below therefore shift the tonality by -3 in major and by +3 in
                             ' minor.
-                            Dim momo As Short = CShort(Score.IsMinor(0)) * 2 + 1
+                            Dim ModeSign As Short = CShort(Score.IsMinor(0)) * 2 + 1
                             Dim tonality As Short = Score.Tonality(0)
                             Dim KeyBox As ComboBox = DirectCast(colKeyBox(cLabel.Index), ComboBox)
                             ' Each row is (tonality, minor flag as -1 or 0). Rows 0-2 keep the
                             ' tonality, rows 3-5 add 1 and rows 6-8 subtract 1. In each group the
                             ' first row keeps the mode, the second flips it, and the third flips
-                            ' it and shifts by 3 * momo. Example: tonality 2 major gives (2,0)
+                            ' it and shifts by 3 * ModeSign. Example: tonality 2 major gives (2,0)
                             ' (2,-1) (-1,-1) (3,0) (3,-1) (0,-1) (1,0) (1,-1) (-2,-1).
                             BoxTonality(0, 0) = tonality
                             BoxTonality(0, 1) = CShort(Score.IsMinor(0))
                             BoxTonality(1, 0) = tonality
                             BoxTonality(1, 1) = CShort(minor)
-                            BoxTonality(2, 0) = tonality - (3 * momo)
+                            BoxTonality(2, 0) = tonality - (3 * ModeSign)
                             BoxTonality(2, 1) = CShort(minor)
                             BoxTonality(3, 0) = tonality + 1
                             BoxTonality(3, 1) = CShort(Score.IsMinor(0))
                             BoxTonality(4, 0) = tonality + 1
                             BoxTonality(4, 1) = CShort(minor)
-                            BoxTonality(5, 0) = tonality + 1 - (3 * momo)
+                            BoxTonality(5, 0) = tonality + 1 - (3 * ModeSign)
                             BoxTonality(5, 1) = CShort(minor)
                             BoxTonality(6, 0) = tonality - 1
                             BoxTonality(6, 1) = CShort(Score.IsMinor(0))
                             BoxTonality(7, 0) = tonality - 1
                             BoxTonality(7, 1) = CShort(minor)
-                            BoxTonality(8, 0) = tonality - 1 - (3 * momo)
+                            BoxTonality(8, 0) = tonality - 1 - (3 * ModeSign)
                             BoxTonality(8, 1) = CShort(minor)
                             With KeyBox.Items
                                 .Clear()
@@ -550,7 +550,7 @@ Public Class frmMain
     ''' one, and 2 no chord detected.
     ''' </summary>
     Public Sub ChordColor(ByVal CheckChordLabel As ChordLabel, ByVal CheckNum As Short)
-        Dim Water As Color = Color.Magenta
+        Dim Magenta As Color = Color.Magenta
         Dim Black As Color = Color.Black
         With CheckChordLabel
             Select Case CheckNum
@@ -559,12 +559,12 @@ Public Class frmMain
                     .CheckForeColor = Black
                     Me.ToolTip1.SetToolTip(CheckChordLabel, "")
                 Case 1
-                    .ForeColor = Water
-                    .CheckForeColor = Water
+                    .ForeColor = Magenta
+                    .CheckForeColor = Magenta
                     Me.ToolTip1.SetToolTip(CheckChordLabel, fMessage.StringWord(208))
                 Case 2
-                    .ForeColor = Water
-                    .CheckForeColor = Water
+                    .ForeColor = Magenta
+                    .CheckForeColor = Magenta
                     Me.ToolTip1.SetToolTip(CheckChordLabel, fMessage.StringWord(209))
             End Select
         End With
