@@ -673,7 +673,7 @@ Public Class frmMain
         If MoveKey(e.KeyData) Then Exit Sub
         If Score.Bars > 0 Then
             If CurNoteIndex > 0 Then
-                Dim CurNotePosition As Integer = cNote(CurNoteIndex)
+                Dim CurNoteArea As Integer = cNote(CurNoteIndex)
                 Select Case e.KeyCode
                     Case Keys.Delete
                         If CurNoteIndex > 0 Then
@@ -684,50 +684,50 @@ Public Class frmMain
                     Case Keys.B
                         ' B and OemMinus apply -1; V, Shift+3 and Oemplus apply +1. Only notes
                         ' with a voice are changed.
-                        If cSharpFlat.HalfNote(CurNoteIndex, -1, CurNotePosition) <> "" And cNote.Voice(CurNoteIndex) > 0 Then
-                            cSharpFlat.HalfInterval(cSharpFlat.HalfNote(CurNoteIndex, -1, CurNotePosition), CurNoteIndex, -1)
+                        If cSharpFlat.HalfNote(CurNoteIndex, -1, CurNoteArea) <> "" And cNote.Voice(CurNoteIndex) > 0 Then
+                            cSharpFlat.HalfInterval(cSharpFlat.HalfNote(CurNoteIndex, -1, CurNoteArea), CurNoteIndex, -1)
 
                         End If
 
                     ' VB turns True into -1. With Shift held this is -1 And Keys.D3 = Keys.D3 and
                     ' matches the 3 key; without Shift it is 0 and matches no key press.
                     Case (CInt(e.Shift) And Keys.D3)
-                        If cSharpFlat.HalfNote(CurNoteIndex, 1, CurNotePosition) <> "" And cNote.Voice(CurNoteIndex) > 0 Then
-                            cSharpFlat.HalfInterval(cSharpFlat.HalfNote(CurNoteIndex, 1, CurNotePosition), CurNoteIndex, 1)
+                        If cSharpFlat.HalfNote(CurNoteIndex, 1, CurNoteArea) <> "" And cNote.Voice(CurNoteIndex) > 0 Then
+                            cSharpFlat.HalfInterval(cSharpFlat.HalfNote(CurNoteIndex, 1, CurNoteArea), CurNoteIndex, 1)
 
                         End If
                     Case Keys.V
-                        If cSharpFlat.HalfNote(CurNoteIndex, 1, CurNotePosition) <> "" And cNote.Voice(CurNoteIndex) > 0 Then
-                            cSharpFlat.HalfInterval(cSharpFlat.HalfNote(CurNoteIndex, 1, CurNotePosition), CurNoteIndex, 1)
+                        If cSharpFlat.HalfNote(CurNoteIndex, 1, CurNoteArea) <> "" And cNote.Voice(CurNoteIndex) > 0 Then
+                            cSharpFlat.HalfInterval(cSharpFlat.HalfNote(CurNoteIndex, 1, CurNoteArea), CurNoteIndex, 1)
 
                         End If
 
                     Case Keys.Oemplus
-                        If cSharpFlat.HalfNote(CurNoteIndex, 1, CurNotePosition) <> "" And cNote.Voice(CurNoteIndex) > 0 Then
-                            cSharpFlat.HalfInterval(cSharpFlat.HalfNote(CurNoteIndex, 1, CurNotePosition), CurNoteIndex, 1)
+                        If cSharpFlat.HalfNote(CurNoteIndex, 1, CurNoteArea) <> "" And cNote.Voice(CurNoteIndex) > 0 Then
+                            cSharpFlat.HalfInterval(cSharpFlat.HalfNote(CurNoteIndex, 1, CurNoteArea), CurNoteIndex, 1)
 
                         End If
 
                     Case Keys.OemMinus
-                        If cSharpFlat.HalfNote(CurNoteIndex, -1, CurNotePosition) <> "" And cNote.Voice(CurNoteIndex) > 0 Then
-                            cSharpFlat.HalfInterval(cSharpFlat.HalfNote(CurNoteIndex, -1, CurNotePosition), CurNoteIndex, -1)
+                        If cSharpFlat.HalfNote(CurNoteIndex, -1, CurNoteArea) <> "" And cNote.Voice(CurNoteIndex) > 0 Then
+                            cSharpFlat.HalfInterval(cSharpFlat.HalfNote(CurNoteIndex, -1, CurNoteArea), CurNoteIndex, -1)
 
                         End If
 
                 End Select
             End If
             If CurInsertArea > 0 And CurInsertArea <= Score.AreaCount Then
-                Dim point As Short
+                Dim VoiceNumber As Short
 
                 Dim Counter As Integer
                 Dim NoteVoice As String = ""
-                Dim volume As Short
+                Dim VoicePair As Short
                 If fIndicator.lblVoice.Tag > 0 Then
-                    point = CShort(fIndicator.lblVoice.Tag)
+                    VoiceNumber = CShort(fIndicator.lblVoice.Tag)
                 Else
-                    ' With no voice picked in the indicator, point becomes the first voice without
+                    ' With no voice picked in the indicator, VoiceNumber becomes the first voice without
                     ' a note here. The search runs from soprano down in bass exercises and free
-                    ' scores, and from bass up in the other exercises. point stays 0, and nothing
+                    ' scores, and from bass up in the other exercises. VoiceNumber stays 0, and nothing
                     ' is entered, when all four voices are filled.
                     If Score.IsExercises Then
                         If Score.IsBase(CurInsertArea) Then
@@ -743,7 +743,7 @@ Public Class frmMain
                                         NoteVoice = "Soprano"
                                 End Select
                                 If CurrentArea(CurInsertArea, NoteVoice) = 0 Then
-                                    point = Counter
+                                    VoiceNumber = Counter
                                     Exit For
                                 End If
                             Next
@@ -761,7 +761,7 @@ Public Class frmMain
                                         NoteVoice = "Soprano"
                                 End Select
                                 If CurrentArea(CurInsertArea, NoteVoice) = 0 Then
-                                    point = Counter
+                                    VoiceNumber = Counter
                                     Exit For
                                 End If
 
@@ -781,7 +781,7 @@ Public Class frmMain
                                     NoteVoice = "Soprano"
                             End Select
                             If CurrentArea(CurInsertArea, NoteVoice) = 0 Then
-                                point = Counter
+                                VoiceNumber = Counter
                                 Exit For
                             End If
 
@@ -790,8 +790,8 @@ Public Class frmMain
                 End If
 
 
-                If point > 0 Then
-                    Select Case point - 1
+                If VoiceNumber > 0 Then
+                    Select Case VoiceNumber - 1
                         Case 0
                             NoteVoice = "Bass"
                         Case 1
@@ -808,7 +808,7 @@ Public Class frmMain
                     End If
                     ' Voices 1 and 2 give 0, voices 3 and 4 give 1. The upper pair's key row is
                     ' therefore offset by 25 positions.
-                    volume = ((point + 1) \ 2) - 1
+                    VoicePair = ((VoiceNumber + 1) \ 2) - 1
                     Dim NoteX As Single = NotesAreaX(CurInsertArea)
                     Dim SaveNoteIndex As Integer = CurNoteIndex
                     Dim NoteY As Single
@@ -820,39 +820,39 @@ Public Class frmMain
                     ' nothing.
                     Select Case CInt(e.KeyCode) - 48
                         Case 40
-                            RapidKey = CShort(10 + (volume * 25))
+                            RapidKey = CShort(10 + (VoicePair * 25))
                         Case 42
-                            RapidKey = CShort(11 + (volume * 25))
+                            RapidKey = CShort(11 + (VoicePair * 25))
                         Case 17
-                            RapidKey = CShort(12 + (volume * 25))
+                            RapidKey = CShort(12 + (VoicePair * 25))
                         Case 33
-                            RapidKey = CShort(13 + (volume * 25))
+                            RapidKey = CShort(13 + (VoicePair * 25))
                         Case 1
-                            RapidKey = CShort(14 + (volume * 25))
+                            RapidKey = CShort(14 + (VoicePair * 25))
                         Case 2
-                            RapidKey = CShort(15 + (volume * 25))
+                            RapidKey = CShort(15 + (VoicePair * 25))
                         Case 3
-                            RapidKey = CShort(16 + (volume * 25))
+                            RapidKey = CShort(16 + (VoicePair * 25))
                         Case 4
-                            RapidKey = CShort(17 + (volume * 25))
+                            RapidKey = CShort(17 + (VoicePair * 25))
                         Case 5
-                            RapidKey = CShort(18 + (volume * 25))
+                            RapidKey = CShort(18 + (VoicePair * 25))
                         Case 6
-                            RapidKey = CShort(19 + (volume * 25))
+                            RapidKey = CShort(19 + (VoicePair * 25))
                         Case 7
-                            RapidKey = CShort(20 + (volume * 25))
+                            RapidKey = CShort(20 + (VoicePair * 25))
                         Case 8
-                            RapidKey = CShort(21 + (volume * 25))
+                            RapidKey = CShort(21 + (VoicePair * 25))
                         Case 9
-                            RapidKey = CShort(22 + (volume * 25))
+                            RapidKey = CShort(22 + (VoicePair * 25))
                         Case 0
-                            RapidKey = CShort(23 + (volume * 25))
+                            RapidKey = CShort(23 + (VoicePair * 25))
                         Case 31
-                            RapidKey = CShort(24 + (volume * 25))
+                            RapidKey = CShort(24 + (VoicePair * 25))
                         Case 27
-                            RapidKey = CShort(25 + (volume * 25))
+                            RapidKey = CShort(25 + (VoicePair * 25))
                         Case 29
-                            RapidKey = CShort(26 + (volume * 25))
+                            RapidKey = CShort(26 + (VoicePair * 25))
                         Case Else
                             Exit Sub
                     End Select
@@ -862,7 +862,7 @@ Public Class frmMain
                     ' The two position checks run with CurNoteIndex cleared. Both branches below
                     ' put the saved index back.
                     CurNoteIndex = 0
-                    If Not BadPositionUD(RapidKey, CurInsertArea, point) And BadPosition(RapidKey, CurInsertArea, point) = 0 Then
+                    If Not BadPositionUD(RapidKey, CurInsertArea, VoiceNumber) And BadPosition(RapidKey, CurInsertArea, VoiceNumber) = 0 Then
                         CurNoteIndex = SaveNoteIndex
                         ' Replays a mouse click: load the note, make it current, drop it. Clearing
                         ' mClickIndex afterwards keeps MouseMove and MouseUp from treating the
