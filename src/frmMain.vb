@@ -983,7 +983,7 @@ Public Class frmMain
         BuildTonality(0, True, 1)
         Score_Initialize(fMain.picScore, True)
     End Sub
-    Private i As Single
+    Private DragY As Single
 
     Private Sub picScore_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picScore.MouseDown
         Dim Index As Integer
@@ -1053,19 +1053,19 @@ Public Class frmMain
                     picScore.Cursor = Cursors.No
                 Else
                     picScore.Cursor = Cursors.Hand
-                    ' i caches the last snapped Y, so Note.MouseMove runs only when the drag
+                    ' DragY caches the last snapped Y, so Note.MouseMove runs only when the drag
                     ' reaches another line. It is reset to 0 whenever no drag is active.
-                    If NotesAreaY(e.Y) <> i Then
-                        i = NotesAreaY(e.Y)
-                        Note.MouseMove(DownX, i, picScore)
-                        CurPosLabel.Text = GetNoteString(GetPitchNumber(GetPosition(e.X, i), False, Area), Area).Substring(User.LanguageMusical * 5, 5).TrimEnd()
+                    If NotesAreaY(e.Y) <> DragY Then
+                        DragY = NotesAreaY(e.Y)
+                        Note.MouseMove(DownX, DragY, picScore)
+                        CurPosLabel.Text = GetNoteString(GetPitchNumber(GetPosition(e.X, DragY), False, Area), Area).Substring(User.LanguageMusical * 5, 5).TrimEnd()
                     End If
 
                 End If
 
             Else
 
-                i = 0.0F
+                DragY = 0.0F
                 Dim Index As Integer = Note.GetIndex(e.X, e.Y)
                 If Index > 0 Then
                     fIndicator.LFPath.Text = "Voice=" & colNotes(Index).nVoice
