@@ -818,7 +818,7 @@ Public Class frmMain
                     ' the consecutive values 14 to 23; the other listed keys extend that run.
                     ' Example: digit 1 for voice 3 gives 14 + 25 = 39. An unlisted key enters
                     ' nothing.
-                    Select Case CInt(e.KeyCode) - 48
+                    Select Case CInt(e.KeyCode) - Keys.D0
                         Case 40
                             RapidKey = CShort(10 + (VoicePair * 25))
                         Case 42
