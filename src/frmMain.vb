@@ -948,11 +948,11 @@ Public Class frmMain
                 VoiceName = "Soprano"
         End Select
 
-        Dim Chord As ChordLabel
+        Dim CheckChordLabel As ChordLabel
         For Area As Integer = CurInsertArea + Direction To LastArea Step Direction
 
-            Chord = CType(colChordLabel(Area), ChordLabel)
-            If Chord.EnabledChordBox Then
+            CheckChordLabel = CType(colChordLabel(Area), ChordLabel)
+            If CheckChordLabel.EnabledChordBox Then
                 If fIndicator.lblVoice.Tag > 0 Then
                     If CurrentArea(Area, VoiceName) = 0 Then
                         Return Area
@@ -1375,8 +1375,8 @@ Public Class frmMain
     ''' </summary>
     Private Sub BreakToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim Conetxt As ToolStripMenuItem = DirectCast(sender, ToolStripMenuItem)
-        Dim Chord As ChordLabel = DirectCast(BreakContextMenuStrip.SourceControl, ChordLabel)
-        With Chord
+        Dim changelabel As ChordLabel = DirectCast(BreakContextMenuStrip.SourceControl, ChordLabel)
+        With changelabel
             Select Case Conetxt.Tag
                 Case "Remove"
                     .HalfCadence = False
