@@ -1261,14 +1261,14 @@ Public Class frmMain
     ''' </summary>
     Private Function HalfCadence(ByVal Area As Integer) As Boolean
 
-        Dim Voice As Short
-        Dim Key As Chord = colChords(CStr(4 - (1000 * CShort(Score.IsMinor(Area)))))
+        Dim Found As Short
+        Dim CadenceChord As Chord = colChords(CStr(4 - (1000 * CShort(Score.IsMinor(Area)))))
         ' Tonality times 7, minus 3 in minor. Example: tonality 2 gives 14 in major and 11 in
         ' minor.
         Dim nTonality As Short = (Score.Tonality(Area) * 7) + CShort(Score.IsMinor(Area)) * 3
 
         Dim CheckNote = New Collection
-        Dim CheckBox_NoteIndex = New Collection
+        Dim CheckNoteIndex = New Collection
         Dim nStartSoundLine As Short = (CShort(Score.IsBase(Area)) + 1) * 3 + 1
         HalfCadence = False
 
@@ -1276,10 +1276,10 @@ Public Class frmMain
             Dim AreaNote As clsNotes = DirectCast(colNotes(Index), clsNotes)
             With AreaNote
                 If .Enabled(Index) And AreaNote(Index) = Area Then
-                    ' Collection keys must be unique. CheckBox_NoteIndex holds the same note
+                    ' Collection keys must be unique. CheckNoteIndex holds the same note
                     ' indices in the same order for the loop below.
                     CheckNote.Add(AreaNote, CStr(.NoteIndex(Index)))
-                    CheckBox_NoteIndex.Add(.NoteIndex(Index))
+                    CheckNoteIndex.Add(.NoteIndex(Index))
                 End If
             End With
         Next
@@ -1289,7 +1289,7 @@ Public Class frmMain
                 With BarNote
                     If .Enabled(index) And .Bar(index) = BarsForArea(Area) And BarNote(index) < Area Then
                         CheckNote.Add(BarNote, CStr(.NoteIndex(index)))
-                        CheckBox_NoteIndex.Add(.NoteIndex(index))
+                        CheckNoteIndex.Add(.NoteIndex(index))
                     End If
                 End With
             Next
@@ -1301,13 +1301,13 @@ Public Class frmMain
                     ' Adding 60, a multiple of 12, leaves the remainder unchanged. It keeps the
                     ' dividend non-negative while PitchNumber + 60 >= nTonality; VB's Mod keeps
                     ' the dividend's sign.
-                    If .Voice(CheckBox_NoteIndex(index)) = 1 And ((.PitchNumber(CheckBox_NoteIndex(index)) + 60 - nTonality) Mod 12) = Key(0) Then
-                        Voice = 1
+                    If .Voice(CheckNoteIndex(index)) = 1 And ((.PitchNumber(CheckNoteIndex(index)) + 60 - nTonality) Mod 12) = CadenceChord(0) Then
+                        Found = 1
                     End If
                 Else
                     For counter As Short = 1 To 5
-                        If .Voice(CheckBox_NoteIndex(index)) = 4 And (.PitchNumber(CheckBox_NoteIndex(index)) + 60 - nTonality) Mod 12 = Key(counter) Then
-                            Voice = 1
+                        If .Voice(CheckNoteIndex(index)) = 4 And (.PitchNumber(CheckNoteIndex(index)) + 60 - nTonality) Mod 12 = CadenceChord(counter) Then
+                            Found = 1
                         End If
                     Next
 
@@ -1316,7 +1316,7 @@ Public Class frmMain
             End With
         Next
 
-        If Voice = 1 Then
+        If Found = 1 Then
             HalfCadence = True
         End If
     End Function
