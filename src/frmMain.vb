@@ -1095,7 +1095,7 @@ Public Class frmMain
                                     LinkSharpFlat = colSharpFlat(cNote.LinkOther(Index))
                                     updown = LinkSharpFlat.UpDown
                                 End If
-                                CurPosLabel.Text = GetNoteString(CShort(CurNotePitchNumber), Area, updown, LinkSharpFlat.Name).Substring(User.LanguageMusical * 5, 5).TrimEnd()
+                                CurPosLabel.Text = GetNoteString(CurNotePitchNumber, Area, updown, LinkSharpFlat.Name).Substring(User.LanguageMusical * 5, 5).TrimEnd()
                             Else
                                 CurPosLabel.Text = GetNoteString(PitchNumber, Area).Substring(User.LanguageMusical * 5, 5).TrimEnd()
                             End If
@@ -1120,7 +1120,7 @@ Public Class frmMain
                                 cLabel.Height = 12
                                 If CurPosIndex > 0 Then
                                     With collblPos(CurPosIndex)
-                                        If .Width > CShort(8) Then
+                                        If .Width > 8 Then
 
 
                                             .Visible = False
@@ -1128,9 +1128,9 @@ Public Class frmMain
                                             ' Resolution 4, areas 1, 5 and 9 give (Tag + 3) Mod 4
                                             ' = 0 and get height 8; the others get height 6.
                                             If (CInt(collblPos(CurPosIndex).Tag) + Score.Resolution - 1) Mod Score.Resolution > 0 Then
-                                                .Height = CShort(6)
+                                                .Height = 6
                                             Else
-                                                .Height = CShort(8)
+                                                .Height = 8
                                             End If
                                             .Width -= 30
                                             .Left += 15
@@ -1155,9 +1155,9 @@ Public Class frmMain
                                     .Text = ""
                                     .Visible = False
                                     If (CInt(.Tag) + Score.Resolution - 1) Mod Score.Resolution > 0 Then
-                                        .Height = CShort(6)
+                                        .Height = 6
                                     Else
-                                        .Height = CShort(8)
+                                        .Height = 8
                                     End If
                                     .Width -= 30
                                     .Left += 15
@@ -1176,9 +1176,9 @@ Public Class frmMain
                                 .Visible = False
 
                                 If (CInt(.Tag) + Score.Resolution - 1) Mod Score.Resolution > 0 Then
-                                    .Height = CShort(6)
+                                    .Height = 6
                                 Else
-                                    .Height = CShort(8)
+                                    .Height = 8
                                 End If
                                 .Width -= 30
                                 .Left += 15
