@@ -193,7 +193,6 @@ Public Class SharpFlat
         Dim xLastPosition As Short
         Dim xFlatOrSharp As String
         Dim xLastPitchNumber As Short
-        Dim xLayer As Integer
         Dim xLastPitchUD As Short
         Dim xPosition As Short
         Dim xSharpFlat As SharpFlat
@@ -202,7 +201,6 @@ Public Class SharpFlat
         ' Difference between the two GetPitchNumber readings for this staff position; only -1, 0
         ' and 1 select a table below.
         xLastPosition = GetPitchNumber(xPosition, False, Area) - GetPitchNumber(xPosition, True, Area)
-        xLayer = cNote.LinkItem(Index)
         xFlatOrSharp = ""
         ' Offset of the note's pitch from GetPitchNumber(..., False, ...). With no earlier sign, a
         ' note already raised gives 1: a further raise returns "" and a lowering returns
@@ -588,7 +586,6 @@ Public Class SharpFlat
                 ' and its Slide grows by 10, so the sign starts 10 further right as well.
                 If xLayer > 0 Then
                     If cNote.Voice(Index) < cNote.Voice(xLayer) Then
-                        Dim xLocationX2 As Integer = cNote.LocationX(xLayer)
                         xLocationX = xLocationX + 10
                         Note.Move(Index, xLocationX, xLocationY, Brushes.Black)
                         cNote.Slide(Index) = cNote.Slide(Index) + 10
@@ -646,8 +643,7 @@ Public Class SharpFlat
         Else
             ' Deleting the sign repairs later notes through HalfDisable before the pitch is
             ' shifted.
-            Dim xNote As Integer = cNote.LinkItem(Index)
-            cSharpFlat.Delete(xNote, xCanvas)
+            cSharpFlat.Delete(cNote.LinkItem(Index), xCanvas)
             cNote.PitchNumber(Index) += UpDown
         End If
 
