@@ -428,7 +428,7 @@ Public Class SharpFlat
     ''' The glyph starts 9 left of and 2 below (X, Y).
     ''' </summary>
     Public Sub Draw(ByVal StringName As String, ByVal Color As Brush, ByVal Canvas As PictureBox, ByVal X As Single, ByVal Y As Single)
-        Dim xPictureBox As Graphics = Canvas.CreateGraphics
+        Dim xGraphics As Graphics = Canvas.CreateGraphics
         Dim xLayout As New Rectangle(X - 9, Y + 2, 0, 0)
         ' On the main form the glyph is drawn into flagGraphics and flagScore is shown as the
         ' background. Elsewhere it goes straight onto the control and is lost at its next repaint.
@@ -436,9 +436,9 @@ Public Class SharpFlat
             flagGraphics.DrawString(StringName, fNote, Color, xLayout, StringFormat)
             Canvas.BackgroundImage = flagScore
             Canvas.Invalidate()
-        Else : xPictureBox.DrawString(StringName, fNote, Color, xLayout, StringFormat)
+        Else : xGraphics.DrawString(StringName, fNote, Color, xLayout, StringFormat)
         End If
-        xPictureBox.Dispose()
+        xGraphics.Dispose()
     End Sub
     ''' <summary>
     ''' Erases first, while the sign is still enabled and linked. It then disables the sign and
@@ -455,9 +455,9 @@ Public Class SharpFlat
     Public Sub HalfDisable(ByVal Index As Integer)
         Dim xCount As Integer
         Dim xLinkItem As Integer
-        Dim xSharp As clsNotes
-        Dim xLiedText As clsNotes
-        Dim xStandState As clsNotes
+        Dim xCheckNote As clsNotes
+        Dim xEarlierNote As clsNotes
+        Dim xOtherNote As clsNotes
         Dim xNoteIndex As Integer
 
         Dim xSharpFlatItem As SharpFlat = colSharpFlat.Item(Index)
@@ -475,53 +475,53 @@ Public Class SharpFlat
             .LinkItem(xSharpFlatItem.LinkNote) = 0
             ' Visits every note whose earlier sign was this one. xCount is used as the note index,
             ' so colNotes must enumerate in index order from 1.
-            For Each xSharp In colNotes
+            For Each xCheckNote In colNotes
                 xCount = xCount + 1
-                If xSharp.Enabled(xCount) And xSharp.LinkOther(xCount) = Index Then
-                    xLiedText = colNotes.Item(1)
+                If xCheckNote.Enabled(xCount) And xCheckNote.LinkOther(xCount) = Index Then
+                    xEarlierNote = colNotes.Item(1)
                     xLinkItem = 0
                     xNoteIndex = 0
-                    Dim xCountLied As Integer = 0
-                    For Each xStandState In colNotes
-                        xCountLied = xCountLied + 1
-                        If xCountLied <= colNotes.Count Then
+                    Dim xCountOther As Integer = 0
+                    For Each xOtherNote In colNotes
+                        xCountOther = xCountOther + 1
+                        If xCountOther <= colNotes.Count Then
                             ' Finds the nearest earlier note with its own sign in the same bar and
                             ' position. Its Item must lie between the best found so far and this
                             ' note's Item.
-                            If xStandState.Enabled(xCountLied) And xStandState.Position(xCountLied) = xSharp.Position(xCount) And xStandState.Item(xCountLied) > xLinkItem And xStandState.Item(xCountLied) < xSharp.Item(xCount) And xStandState.Bar(xCountLied) = xSharp.Bar(xCount) And xStandState.LinkItem(xCountLied) > 0 Then
-                                xLinkItem = xStandState.Item(xCountLied)
-                                xNoteIndex = xStandState.NoteIndex(xCountLied)
-                                xLiedText = colNotes.Item(xNoteIndex)
+                            If xOtherNote.Enabled(xCountOther) And xOtherNote.Position(xCountOther) = xCheckNote.Position(xCount) And xOtherNote.Item(xCountOther) > xLinkItem And xOtherNote.Item(xCountOther) < xCheckNote.Item(xCount) And xOtherNote.Bar(xCountOther) = xCheckNote.Bar(xCount) And xOtherNote.LinkItem(xCountOther) > 0 Then
+                                xLinkItem = xOtherNote.Item(xCountOther)
+                                xNoteIndex = xOtherNote.NoteIndex(xCountOther)
+                                xEarlierNote = colNotes.Item(xNoteIndex)
                             End If
                         End If
                     Next
                     ' A note's own sign is deleted when it no longer changes the pitch. That is
                     ' when it matches the earlier sign's pitch or, with no earlier sign, the base
                     ' pitch.
-                    If xSharp.LinkItem(xCount) > 0 Then
+                    If xCheckNote.LinkItem(xCount) > 0 Then
                         If xLinkItem > 0 Then
-                            If xLiedText.PitchNumber(xNoteIndex) = xSharp.PitchNumber(xCount) Then
+                            If xEarlierNote.PitchNumber(xNoteIndex) = xCheckNote.PitchNumber(xCount) Then
                                 Me.Delete(.LinkItem(xCount), fMain.picScore)
-                                xSharp.PitchNumber(xCount) = xLiedText.PitchNumber(xNoteIndex)
+                                xCheckNote.PitchNumber(xCount) = xEarlierNote.PitchNumber(xNoteIndex)
                             End If
-                            xSharp.LinkOther(xCount) = xLiedText.LinkItem(xNoteIndex)
+                            xCheckNote.LinkOther(xCount) = xEarlierNote.LinkItem(xNoteIndex)
                         Else
-                            If xSharp.PitchNumber(xCount) = GetPitchNumber(xSharp.Position(xCount), False, xSharp.Item(xCount)) Then
+                            If xCheckNote.PitchNumber(xCount) = GetPitchNumber(xCheckNote.Position(xCount), False, xCheckNote.Item(xCount)) Then
                                 Me.Delete(.LinkItem(xCount), fMain.picScore)
-                                xSharp.LinkItem(xCount) = 0
-                                xSharp.PitchNumber(xCount) = GetPitchNumber(xSharp.Position(xCount), False, xSharp.Item(xCount))
+                                xCheckNote.LinkItem(xCount) = 0
+                                xCheckNote.PitchNumber(xCount) = GetPitchNumber(xCheckNote.Position(xCount), False, xCheckNote.Item(xCount))
                             End If
-                            xSharp.LinkOther(xCount) = 0
+                            xCheckNote.LinkOther(xCount) = 0
                         End If
                     Else
                         ' A note without its own sign takes pitch and link from the earlier sign,
                         ' or falls back to the base pitch.
                         If xLinkItem > 0 Then
-                            xSharp.LinkOther(xCount) = xLiedText.LinkItem(xNoteIndex)
-                            xSharp.PitchNumber(xCount) = xLiedText.PitchNumber(xNoteIndex)
+                            xCheckNote.LinkOther(xCount) = xEarlierNote.LinkItem(xNoteIndex)
+                            xCheckNote.PitchNumber(xCount) = xEarlierNote.PitchNumber(xNoteIndex)
                         Else
-                            xSharp.LinkOther(xCount) = 0
-                            xSharp.PitchNumber(xCount) = GetPitchNumber(xSharp.Position(xCount), False, xSharp.Item(xCount))
+                            xCheckNote.LinkOther(xCount) = 0
+                            xCheckNote.PitchNumber(xCount) = GetPitchNumber(xCheckNote.Position(xCount), False, xCheckNote.Item(xCount))
                         End If
                     End If
                 End If
