@@ -925,12 +925,12 @@ Public Class frmMain
     ''' picked in the indicator, areas where that voice already has a note are skipped. Returns 0
     ''' when none is left, and never returns the current area.
     ''' </summary>
-    Public Function NextArea(ByVal Preview As Boolean) As Integer
-        ' CShort(True) is -1, so Preview walks backward down to area 1; otherwise it walks forward
+    Public Function NextArea(ByVal Previous As Boolean) As Integer
+        ' CShort(True) is -1, so Previous walks backward down to area 1; otherwise it walks forward
         ' up to AreaCount.
-        Dim Direction As Short = CShort(Preview) * 2 + 1
+        Dim Direction As Short = CShort(Previous) * 2 + 1
         Dim LastArea As Integer
-        If Preview Then
+        If Previous Then
             LastArea = 1
         Else
             LastArea = Score.AreaCount
