@@ -696,14 +696,14 @@ Partial Public Class frmBase
         Try
             If My.Computer.FileSystem.DirectoryExists(FOLDER1) = True Then
                 ' Only the first nine entries are leaf folders that hold an Answer folder.
-                ' DstFolder is the move source and SrcFolder the move target. MoveDirectory throws
-                ' if the target already exists, because it does not overwrite by default.
+                ' MoveDirectory throws if the target already exists, because it does not
+                ' overwrite by default.
                 For i As Integer = 0 To 8
-                    DstFolder = FOLDER1 & SubFolder(i) & "\Answer"
-                    SrcFolder = FOLDER2 & SubFolder(i) & "\Answer"
-                    If My.Computer.FileSystem.DirectoryExists(DstFolder) = True Then
+                    SrcFolder = FOLDER1 & SubFolder(i) & "\Answer"
+                    DstFolder = FOLDER2 & SubFolder(i) & "\Answer"
+                    If My.Computer.FileSystem.DirectoryExists(SrcFolder) = True Then
                         '*客に所属するフォルダを移動
-                        My.Computer.FileSystem.MoveDirectory(DstFolder, SrcFolder)
+                        My.Computer.FileSystem.MoveDirectory(SrcFolder, DstFolder)
                     End If
                 Next
                 ' All twelve entries are deleted in array order, leaf folders first and their
