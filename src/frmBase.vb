@@ -68,12 +68,12 @@ Partial Public Class frmBase
                 ' Read before FinishKeyPress clears Tag: selecting the voice in entry ends the entry.
                 Dim Active As Boolean = (fIndicator.lblVoice.Tag = Voice)
                 FinishKeyPress()
-                Dim lblPos As Label
-                lblPos = fIndicator.lblVoice
+                Dim lblVoice As Label
+                lblVoice = fIndicator.lblVoice
                 If Active Then Return
-                lblPos.Text = fMessage.StringWord(Voice + 103)
-                lblPos.Visible = True
-                lblPos.Tag = Voice
+                lblVoice.Text = fMessage.StringWord(Voice + 103)
+                lblVoice.Visible = True
+                lblVoice.Tag = Voice
                 CurInsertArea = 0
                 Dim ind2 As Integer
                 ' NextArea returns 0 when there is no free place, and then entry is ended at once.
