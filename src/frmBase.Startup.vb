@@ -68,8 +68,6 @@ Partial Public Class frmBase
             Score.IsMinor(0) = False
             If User.Language = 0 Then SplashScreen1.Init("Starting") Else SplashScreen1.Init("起動中")
             'メニュー表示位置を決める
-            Dim SCRx As Integer = Screen.PrimaryScreen.WorkingArea.Width
-            Dim SCRY As Integer = Screen.PrimaryScreen.WorkingArea.Height
             MaxPosition = 53
             MinPosition = 7
             With fMain
@@ -301,7 +299,6 @@ Partial Public Class frmBase
     End Sub
 
     Private Sub VerCheck()
-        Dim path As String = DocFolderPath & "\Exercises"
         Dim filstr As String
         Dim msg(4) As Integer
         Dim rttxt As String
