@@ -300,7 +300,7 @@ Partial Public Class frmBase
 
     Private Sub VerCheck()
         Dim filstr As String
-        Dim msg(4) As Integer
+        Dim verNum(4) As Integer
         Dim rttxt As String
         With fMessage
             Try
@@ -316,7 +316,7 @@ Partial Public Class frmBase
                             ' implicitly; a non-numeric line throws and its message goes to the status
                             ' label through the inner Catch. The sixth line is the web message.
                             For i As Integer = 0 To 4
-                                msg(i) = sr.ReadLine
+                                verNum(i) = sr.ReadLine
                             Next
                             WebMessage = sr.ReadLine
                         End Using
@@ -326,7 +326,7 @@ Partial Public Class frmBase
                         If WebMessage = My.Settings.WebMessage Then WebMessage = ""
                         My.Computer.FileSystem.DeleteFile(filstr)
                         For i As Integer = 0 To 3
-                            If msg(i) > User.AppVersion(i) Then 'Version is up
+                            If verNum(i) > User.AppVersion(i) Then 'Version is up
                                 ' The message box appears only while UpdateDisplay is 0; after
                                 ' that the notice goes to the status line, and only if no web
                                 ' message took the slot. UpdateDisplay is reset to 0 after a
@@ -338,7 +338,7 @@ Partial Public Class frmBase
                                 End If
                                 My.Settings.UpdateDisplay += 1
                                 Exit For
-                            ElseIf msg(i) < User.AppVersion(i) Then 'beta version
+                            ElseIf verNum(i) < User.AppVersion(i) Then 'beta version
                                 Exit For
                             End If
                         Next
