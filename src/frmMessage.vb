@@ -63,9 +63,9 @@ Public Class frmMessage
 
     ' The chord's name, the same text the chord boxes list; "" for 0 or an unknown chord.
     Public Function ChordName(ByVal Index As Integer) As String
-        Dim cName As Chord = Chord.Find(Index)
-        If cName Is Nothing Then Return ""
-        Return cName.Name
+        Dim FoundChord As Chord = Chord.Find(Index)
+        If FoundChord Is Nothing Then Return ""
+        Return FoundChord.Name
     End Function
 
     '*************************************************************************************************
